@@ -1,0 +1,73 @@
+''' <summary>
+''' Same as ComboBoxSelectIndex, but records SelectedValue, so the undo entry holds the bound value
+''' rather than the list position.
+''' </summary>
+Public Class ComboBoxSelectValue
+    Inherits ComboBox
+
+    Protected Overrides Sub OnEnter(ByVal e As System.EventArgs)
+        MyBase.OnEnter(e)
+
+        If Not Me.DataBindings.Count > 0 Then Exit Sub
+
+        Dim binding As Binding
+
+        binding = Me.DataBindings(0)
+
+        Dim bindingSource As BindingSource
+
+        bindingSource = binding.DataSource
+
+        Dim o As Object
+
+        o = bindingSource.DataSource
+
+        Dim objectType As Integer
+        Dim source As String
+
+        source = o.GetType.Name
+        objectType = frmLogFrame.LogFrame.GetObjectType(source)
+
+        Dim propName As String
+
+        propName = Me.Name
+        If propName.StartsWith("cmb") Then
+            propName = propName.Substring(3)
+        End If
+
+        ' Example: cmbStartDate becomes "Start date" after the type-name prefix.
+        Dim item As String = System.Text.RegularExpressions.Regex.Replace(propName, "([A-Z])", " $1", System.Text.RegularExpressions.RegexOptions.Compiled).Trim()
+        item = item.Substring(0, 1) + item.Substring(1).ToLower()
+        item = source + " - " + item
+
+        With frmLogFrame.UndoBuffer
+            .Guid = o.Guid
+            .IsRtf = False
+            .ObjectType = objectType
+            .Item = item
+            .ActionIndex = -1
+            .OldValue = Me.SelectedValue
+            .PropertyName = propName
+        End With
+    End Sub
+
+    Protected Overrides Sub OnSelectedIndexChanged(ByVal e As System.EventArgs)
+        MyBase.OnSelectedIndexChanged(e)
+
+        With frmLogFrame.UndoBuffer
+            .ActionIndex = 1
+        End With
+
+    End Sub
+
+    Protected Overrides Sub OnValidated(ByVal e As System.EventArgs)
+        MyBase.OnValidated(e)
+        With frmLogFrame
+            .UndoBuffer.NewValue = Me.SelectedValue
+            ' Only logs an entry when the value differs from the one captured on entry; the
+            ' comparison is late-bound on Object.
+            If .UndoBuffer.OldValue <> .UndoBuffer.NewValue Then .AddToUndoList()
+        End With
+    End Sub
+
+End Class

@@ -1,0 +1,60 @@
+Public Class RTFcellLogFrame
+   Inherits DataGridViewTextBoxCell
+
+
+    Public Overloads Overrides Sub InitializeEditingControl(ByVal rowIndex As Integer, ByVal initialFormattedValue As Object, ByVal dataGridViewCellStyle As DataGridViewCellStyle)
+        MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
+
+        ' The cast relies on EditType returning RTFeditingControlLogFrame.
+        Dim ctl As RTFeditingControlLogFrame = CType(Me.DataGridView.EditingControl, RTFeditingControlLogFrame)
+
+        ' Any failure, such as a Value that is not valid RTF, is swallowed and leaves the rest of
+        ' the setup skipped.
+        Try
+            ctl.Rtf = CType(Me.Value, String)
+
+            ' Any literal "{" in the text also triggers this reset and clears the editor content.
+            If ctl.Text.Contains("{") Then
+                'something strange happens and we get values of rtf as part of text value - reset
+                ctl.Rtf = ""
+            End If
+
+            ' Empty cells, including new rows, get the default font so the first typed text uses
+            ' it.
+            If ctl.Text = "" Then
+
+                Dim fntStandard As Font = My.Settings.setDefaultFont
+                ctl.Font = My.Settings.setDefaultFont
+                ctl.SelectionFont = (My.Settings.setDefaultFont)
+
+                fntStandard = Nothing
+
+            End If
+
+            ctl.ScrollBars = RichTextBoxScrollBars.None
+            ctl.BeforeFirstStroke = True
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Public Overrides ReadOnly Property EditType() As System.Type
+        Get
+            Return GetType(RTFeditingControlLogFrame)
+        End Get
+    End Property
+
+    Public Overrides ReadOnly Property ValueType() As System.Type
+        Get
+            'Return the type of the value that is stored in the cell.
+            Return GetType(String)
+        End Get
+    End Property
+
+    Public Overrides ReadOnly Property DefaultNewRowValue() As Object
+        Get
+            Return String.Empty
+        End Get
+    End Property
+
+
+End Class

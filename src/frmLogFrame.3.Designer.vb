@@ -1,0 +1,53 @@
+Partial Class frmLogFrame
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents buttonParAlignLeft As System.Windows.Forms.ToolStripButton
+    Friend WithEvents buttonParAlignCentre As System.Windows.Forms.ToolStripButton
+    Friend WithEvents buttonParAlignRight As System.Windows.Forms.ToolStripButton
+    Friend WithEvents LayOutToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RepeatPurposesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RepeatOutputsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator9 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ShowToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ProcessIndicatorsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MeansAndBudgetToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ColumnsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ObjectivesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents IndicatorsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents VerificationSourceToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AssumptionsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator10 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents HideEmptyCellsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripContainer1 As System.Windows.Forms.ToolStripContainer
+    Friend WithEvents tspLayOut As System.Windows.Forms.ToolStrip
+    Friend WithEvents buttonViewStruct As System.Windows.Forms.ToolStripButton
+    Friend WithEvents buttonHideNew As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnViewIndicators As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnViewVerificationSources As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnViewAssumptions As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmbShowIndOrMeans As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents ToolStripSeparator11 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator12 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents LayOutToolBarToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tspStandard As System.Windows.Forms.ToolStrip
+    Friend WithEvents NewToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents OpenToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents SaveToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents PrintToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents toolStripSeparator13 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents CutToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents CopyToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents PasteToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents toolStripSeparator14 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents HelpToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents DeleteToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents DeleteToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator15 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator16 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents StatusStripBottom As System.Windows.Forms.StatusStrip
+    Friend WithEvents ToolStripStatusLabel_Message As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents SplitContainerLogFrame As System.Windows.Forms.SplitContainer
+    Friend WithEvents DetailIndToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PrintPreviewToolStripButton As System.Windows.Forms.ToolStripButton
+End Class
