@@ -3879,6 +3879,65 @@ Partial Public Class DataGridViewLF
 
 #Region "Drag and drop"
 
+#Region "Drag"
+
+    ''' <summary>
+    ''' Follows the mouse during a right-button drag (called from OnMouseMove). The first call of a
+    ''' drag takes the selected block, as SelectionRectangle widens it, as the dragged cells; Drop
+    ''' clears them again. Every call puts the insert line on top of the merged cell under the
+    ''' mouse, across its Nr/text pair, and draws it: Drop hit-tests pStartInsertLine and inserts
+    ''' the dragged items before the item there.
+    ''' </summary>
+    Sub Drag(ByVal x As Integer, ByVal y As Integer)
+        Dim dragInfo As DataGridView.HitTestInfo = Me.HitTest(x, y)
+        Dim intCol, intRow As Integer
+        Dim rSort, rRTF As Rectangle
+
+        If rowStartDrag = -1 Then
+            SelectionRectangle()
+            rowStartDrag = rowStart
+            rowEndDrag = rowEnd
+            colStartDrag = colStart
+            colEndDrag = colEnd
+            strDragColName = Columns(colStartDrag).Name
+        End If
+
+        If dragInfo.Type <> DataGridViewHitTestType.Cell Then Exit Sub
+
+        ' The Nr column of the pair comes first; on data rows the line goes up to the top of the
+        ' merged cell, unless that row is scrolled out of view.
+        intCol = dragInfo.ColumnIndex
+        If Columns(intCol).Name.Contains("RTF") Then intCol -= 1
+        intRow = dragInfo.RowIndex
+        If Grid(intRow).RowType = GridRow.enuRowType.rowNormal Then MoveCurrentCell_MergedCell(intCol + 1, intRow)
+
+        rSort = GetCellDisplayRectangle(intCol, intRow, False)
+        If rSort.IsEmpty Then
+            intRow = dragInfo.RowIndex
+            rSort = GetCellDisplayRectangle(intCol, intRow, False)
+        End If
+        rRTF = GetCellDisplayRectangle(intCol + 1, intRow, False)
+
+        pStartInsertLine = New Point(rSort.Left + 1, rSort.Top + 1)
+        pEndInsertLine = New Point(rRTF.Right - 1, rSort.Top + 1)
+
+        If pStartInsertLine <> pStartInsertLineOld Or pEndInsertLine <> pEndInsertLineOld Then
+            ' The strip of the old line is repainted before the new line is drawn.
+            rClear = New Rectangle(pStartInsertLineOld.X - 1, pStartInsertLineOld.Y - 2, pEndInsertLineOld.X - pStartInsertLineOld.X + 2, 4)
+            Invalidate(rClear)
+            Update()
+
+            Using g As Graphics = Me.CreateGraphics, penInsert As New Pen(Color.Red, 2)
+                g.DrawLine(penInsert, pStartInsertLine, pEndInsertLine)
+            End Using
+
+            pStartInsertLineOld = pStartInsertLine
+            pEndInsertLineOld = pEndInsertLine
+        End If
+    End Sub
+
+#End Region
+
 #Region "Drop"
 
 

@@ -192,6 +192,8 @@ Public Class PrintIdentificationForm
         Dim rText As Rectangle
         Dim pvalue As TargetGroupProperty
 
+        ' With no target group to print, the page stays empty.
+        If TargetGroups.Count = 0 Then Exit Sub
         Dim tg As TargetGroup = TargetGroups.Item(intTargetGroupIndex)
 
         PrintPageHeader(e)
@@ -352,8 +354,8 @@ Public Class PrintIdentificationForm
             intLastRowY = 0
             e.HasMorePages = True
         ElseIf intTargetGroupIndex = Me.TargetGroups.Count - 1 Then
-            'check if all properties of last targetgroup are printed
-            If intPropertyIndex < Me.TargetGroups.Item(intTargetGroupIndex).TargetGroupProperties.Count Then
+            'check if all properties of last targetgroup are printed; at index 0 it is yet to start
+            If intPropertyIndex = 0 Or intPropertyIndex < Me.TargetGroups.Item(intTargetGroupIndex).TargetGroupProperties.Count Then
                 intLastRowY = 0
                 e.HasMorePages = True
             End If

@@ -751,13 +751,6 @@ Public Class PrintPMF
                     End If
 
                 Else
-                    If Me.ClippedStruct = "" _
-                    And Me.ClippedIndicator = "" _
-                    And Me.ClippedTargets = "" _
-                    And Me.ClippedVerificationSource = "" Then
-                        intRowIndex = intRowIndex + 1
-                    End If
-
                     intLastRowY = 0
 
                     e.HasMorePages = True

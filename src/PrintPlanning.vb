@@ -417,6 +417,198 @@ Public Class PrintPlanning
     End Sub
 
     ''' <summary>
+    ''' Lays the chart out on the first page of a job: sort and text columns on the left, the
+    ''' planning area in the rest of the width. sngScale gives page units per day: 20 for days, 4 for
+    ''' weeks, a year over the planning width for months, and the whole period for years. A chart
+    ''' wider than one page runs over several pages side by side (intHorPages), each page again
+    ''' starting from the rows at intStartIndex.
+    ''' </summary>
+    Private Sub SetPageLayout(ByVal graphics As Graphics)
+        Dim intDays As Integer = Math.Max(1, PeriodUntil.Subtract(PeriodFrom).Days + 1)
+
+        SetSortWidth(graphics)
+        StructTextWidth = CInt(PrintWidth / 4)
+        PlanningWidth = PrintWidth - StructSortWidth - StructTextWidth
+
+        Select Case PeriodView
+            Case 0
+                sngScale = 20
+            Case 1
+                sngScale = 4
+            Case 2
+                sngScale = CSng(PlanningWidth / 366)
+            Case Else
+                sngScale = CSng(PlanningWidth / intDays)
+        End Select
+
+        TotalPlanningWidth = CInt(intDays * sngScale)
+        intHorPages = Math.Max(1, CInt(Math.Ceiling(TotalPlanningWidth / PlanningWidth)))
+        intCurrentHorPage = 1
+        intStartIndex = 0
+    End Sub
+
+    Protected Overrides Sub OnPrintPage(ByVal e As System.Drawing.Printing.PrintPageEventArgs)
+        MyBase.OnPrintPage(e)
+
+        Dim g As Graphics = e.Graphics
+        Dim selRow As PlanningGridRow
+        Dim intHeight As Integer
+        Dim dicRowY As New Dictionary(Of Integer, Integer)
+
+        If PageNumber = 1 Then SetPageLayout(g)
+        PlanningX1 = (intCurrentHorPage - 1) * PlanningWidth
+
+        intLastRowY = intTopMargin
+        PrintHeader(g)
+
+        intRowIndex = intStartIndex
+        While intRowIndex < PrintList.Count
+            selRow = PrintList(intRowIndex)
+            intHeight = Math.Max(GetRowHeight(selRow, g), NewCellHeight())
+            RowHeight(intRowIndex) = intHeight
+
+            ' A row is started only when it fits, unless the page holds no row yet.
+            If intRowIndex > intStartIndex And intLastRowY + intHeight > intTopMargin + PrintHeight Then Exit While
+
+            rText = New Rectangle(StructSortX, intLastRowY, StructSortWidth, intHeight)
+            PrintText(selRow.StructSort, rText, g)
+            rText = New Rectangle(StructTextX, intLastRowY, StructTextWidth, intHeight)
+            If selRow.IsKeyMoment Then
+                PrintText(selRow.Text, rText, g, False, True)
+            Else
+                PrintRTF(selRow.Text, rText, g)
+            End If
+
+            rPlanning = New Rectangle(PlanningX, intLastRowY, PlanningWidth, intHeight)
+            PrintBackground(g, intHeight)
+            g.DrawRectangle(penBlack1, rPlanning)
+            PrintPlanningRow(selRow, intHeight, g)
+
+            ' The link runs from the end of the reference row, when that is on this page, to the
+            ' start of this row.
+            dicRowY(intRowIndex) = intLastRowY + CInt(intHeight / 2)
+            If My.Settings.setPrintPlanningShowLinks And selRow.GuidReferenceMoment <> Guid.Empty Then
+                Dim refRow As PlanningGridRow = PrintList.GetByGuid(selRow.GuidReferenceMoment)
+                If refRow IsNot Nothing AndAlso dicRowY.ContainsKey(PrintList.IndexOf(refRow)) Then
+                    g.DrawLine(penBlack1, DateToX(refRow.EndDate, True), dicRowY(PrintList.IndexOf(refRow)), DateToX(selRow.StartDate, False), dicRowY(intRowIndex))
+                End If
+            End If
+
+            intLastRowY += intHeight
+            intRowIndex += 1
+        End While
+
+        ' The pages side by side repeat the same rows; after the last of them the next rows follow.
+        If intCurrentHorPage < intHorPages Then
+            intCurrentHorPage += 1
+            e.HasMorePages = True
+        Else
+            intCurrentHorPage = 1
+            intStartIndex = intRowIndex
+            e.HasMorePages = (intRowIndex < PrintList.Count)
+        End If
+
+        PrintPageNumber(g)
+    End Sub
+
+    ''' <summary>
+    ''' The x of a date's day on this page, kept inside the planning area; boolEnd gives the end of
+    ''' the day.
+    ''' </summary>
+    Private Function DateToX(ByVal datDate As Date, ByVal boolEnd As Boolean) As Integer
+        Dim sngX As Single = datDate.Subtract(PeriodFrom).Days * sngScale - PlanningX1
+        If boolEnd Then sngX += sngScale
+        sngX = Math.Min(Math.Max(sngX, 0), PlanningWidth)
+        Return CInt(PlanningX + sngX)
+    End Function
+
+    ''' <summary>
+    ''' Column headers, with the years, months, weeks or days of the period over the planning area.
+    ''' </summary>
+    Private Sub PrintHeader(ByVal graphics As Graphics)
+        Dim fntHeader As New Font(My.Settings.setDefaultFontUI.FontFamily, My.Settings.setDefaultFontUI.SizeInPoints - 2)
+        Dim datDate As Date = PeriodFrom
+        Dim strFormat As String = "yyyy"
+        Dim intX As Integer
+
+        intHeaderHeight = CInt(graphics.MeasureString("Activities", New Font(My.Settings.setDefaultFontUI, FontStyle.Bold)).Height + 4)
+        PrintText("", New Rectangle(StructSortX, intLastRowY, StructSortWidth, intHeaderHeight), graphics, True)
+        PrintText("Activities and key moments", New Rectangle(StructTextX, intLastRowY, StructTextWidth, intHeaderHeight), graphics, True)
+        PrintText("", New Rectangle(PlanningX, intLastRowY, PlanningWidth, intHeaderHeight), graphics, True)
+
+        Select Case PeriodView
+            Case 0
+                strFormat = "dd"
+            Case 1
+                strFormat = "dd/MM"
+            Case 2
+                strFormat = "MMM yy"
+        End Select
+
+        Do While datDate <= PeriodUntil
+            intX = DateToX(datDate, False)
+            If intX > PlanningX And intX < PlanningP Then graphics.DrawLine(penBlack1, intX, intLastRowY, intX, intLastRowY + intHeaderHeight)
+            If datDate.Subtract(PeriodFrom).Days * sngScale >= PlanningX1 And intX < PlanningP - 10 Then
+                graphics.DrawString(datDate.ToString(strFormat), fntHeader, Brushes.Black, intX + 1, intLastRowY + 2)
+            End If
+            Select Case PeriodView
+                Case 0
+                    datDate = datDate.AddDays(1)
+                Case 1
+                    datDate = datDate.AddDays(7)
+                Case 2
+                    datDate = New Date(datDate.Year, datDate.Month, 1).AddMonths(1)
+                Case Else
+                    datDate = New Date(datDate.Year, 1, 1).AddYears(1)
+            End Select
+        Loop
+
+        intLastRowY += intHeaderHeight
+    End Sub
+
+    ''' <summary>
+    ''' Key moments are a diamond on their date. Activities are a bar in the colour of their type,
+    ''' with a thin line for the preparation before and the follow-up after it, and a bar for each
+    ''' repetition.
+    ''' </summary>
+    Private Sub PrintPlanningRow(ByVal selRow As PlanningGridRow, ByVal intHeight As Integer, ByVal graphics As Graphics)
+        Dim intY As Integer = intLastRowY + CInt(intHeight / 2)
+
+        If selRow.IsKeyMoment Then
+            Dim intX As Integer = DateToX(selRow.StartDate, False)
+            Dim intR As Integer = 5
+            If intX > PlanningX And intX < PlanningP Then
+                graphics.FillPolygon(Brushes.Black, New Point() {New Point(intX, intY - intR), New Point(intX + intR, intY), New Point(intX, intY + intR), New Point(intX - intR, intY)})
+            End If
+            Exit Sub
+        End If
+
+        DetermineActivityStyle(selRow.Type)
+        If selRow.StartPreparation > Date.MinValue And selRow.StartPreparation < selRow.StartDate Then
+            graphics.DrawLine(penBlack2, DateToX(selRow.StartPreparation, False), intY, DateToX(selRow.StartDate, False), intY)
+        End If
+        If selRow.EndFollowUp > selRow.EndDate Then
+            graphics.DrawLine(penBlack2, DateToX(selRow.EndDate, True), intY, DateToX(selRow.EndFollowUp, True), intY)
+        End If
+
+        PrintActivityBar(selRow.StartDate, selRow.EndDate, intHeight, graphics)
+        For i As Integer = 0 To Math.Min(selRow.RepeatStartDates.Count, selRow.RepeatEndDates.Count) - 1
+            PrintActivityBar(selRow.RepeatStartDates(i), selRow.RepeatEndDates(i), intHeight, graphics)
+        Next
+    End Sub
+
+    Private Sub PrintActivityBar(ByVal datStart As Date, ByVal datEnd As Date, ByVal intHeight As Integer, ByVal graphics As Graphics)
+        Dim intX1 As Integer = DateToX(datStart, False)
+        Dim intX2 As Integer = DateToX(datEnd, True)
+
+        If intX2 > intX1 Then
+            rActivity = New Rectangle(intX1, intLastRowY + 4, intX2 - intX1, intHeight - 8)
+            graphics.FillRectangle(MakeGradientBrush(ActivityColor, rActivity.X, rActivity.Y, rActivity.Height), rActivity)
+            graphics.DrawRectangle(penBlack1, rActivity)
+        End If
+    End Sub
+
+    ''' <summary>
     ''' Sets the ActivityColor field rather than returning it. Any type not listed falls back to
     ''' PaleGreen.
     ''' </summary>

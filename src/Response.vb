@@ -19,6 +19,17 @@ Public Class Response
     Private strValueName As String
     Private objGuid As Guid
 
+    ''' <summary>
+    ''' The response types that the responses grid tells apart, as Indicator.ResponseTypes codes.
+    ''' NoResponse is an indicator without a response type.
+    ''' </summary>
+    Public Enum ResponseTypes As Integer
+        NoResponse = 0
+        ObjectiveVerificationToBeNoted = Indicator.ResponseTypes.OpenEnded
+        NumericFloat = Indicator.ResponseTypes.AbsoluteValue
+        NumericInteger = Indicator.ResponseTypes.PercentageValue
+    End Enum
+
     Public Sub New()
     End Sub
     Public Sub New(ByVal label1 As String, ByVal label2 As String, ByVal whitespace As String, ByVal unit As String, ByVal nrdecimals As Integer, ByVal valuename As String)

@@ -330,7 +330,7 @@ Public Class Struct
             Dim objResource As Resource
             If intResCount > 0 Then
                 For Each objResource In Resources
-                    intBudgets += objResource.BudgetItems().Count
+                    intBudgets += objResource.BudgetItems.Count
                 Next
             End If
             Return intBudgets

@@ -1,0 +1,47 @@
+Public Class DetailResource
+    Private objCurrentResource As Resource
+    Private boolTextSelected As Boolean
+
+    Public Sub New(ByVal resource As Resource)
+        InitializeComponent()
+        CurrentResource = resource
+        Me.Dock = DockStyle.Fill
+        LoadItems()
+    End Sub
+
+    Public Property CurrentResource() As Resource
+        Get
+            Return objCurrentResource
+        End Get
+        Set(ByVal value As Resource)
+            objCurrentResource = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' The budget grid reads the selection from the main form when it paints, so a repaint is
+    ''' enough to show the new state.
+    ''' </summary>
+    Public Property TextSelected() As Boolean
+        Get
+            Return boolTextSelected
+        End Get
+        Set(ByVal value As Boolean)
+            boolTextSelected = value
+            Me.Refresh()
+        End Set
+    End Property
+
+    Public Sub LoadItems()
+
+        If CurrentResource IsNot Nothing Then
+            tbResource.Text = CurrentResource.Text
+
+            ' The grid edits the resource's own budget items. They must be assigned before
+            ' LoadColumns, which loads the rows.
+            dgvBudgetItems.BudgetItems = CurrentResource.BudgetItems
+            dgvBudgetItems.LoadColumns()
+        End If
+
+    End Sub
+End Class

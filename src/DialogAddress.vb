@@ -1,0 +1,31 @@
+''' <summary>
+''' Edits one address. The fields are bound to the object itself, so the *LF
+''' controls write into it and record their undo entries as they are edited.
+''' </summary>
+Public Class DialogAddress
+
+    Private AddressBindingSource As New BindingSource
+
+    Public Sub New(ByVal selAddress As Address)
+
+        ' This call is required by the designer.
+        InitializeComponent()
+
+        ' Add any initialization after the InitializeComponent() call.
+        AddressBindingSource.DataSource = selAddress
+        tbStreet.DataBindings.Add(New Binding("Text", AddressBindingSource, "Street"))
+        tbPostalCode.DataBindings.Add(New Binding("Text", AddressBindingSource, "PostalCode"))
+        tbTown.DataBindings.Add(New Binding("Text", AddressBindingSource, "Town"))
+        tbCountry.DataBindings.Add(New Binding("Text", AddressBindingSource, "Country"))
+    End Sub
+
+    Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
+        Me.DialogResult = DialogResult.OK
+        Me.Close()
+    End Sub
+
+    Private Sub Cancel_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cancel_Button.Click
+        Me.DialogResult = DialogResult.Cancel
+        Me.Close()
+    End Sub
+End Class

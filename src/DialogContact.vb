@@ -1,0 +1,30 @@
+''' <summary>
+''' Edits one contact. The fields are bound to the object itself, so the *LF
+''' controls write into it and record their undo entries as they are edited.
+''' </summary>
+Public Class DialogContact
+
+    Private ContactBindingSource As New BindingSource
+
+    Public Sub New(ByVal selContact As Contact)
+
+        ' This call is required by the designer.
+        InitializeComponent()
+
+        ' Add any initialization after the InitializeComponent() call.
+        ContactBindingSource.DataSource = selContact
+        tbFirstName.DataBindings.Add(New Binding("Text", ContactBindingSource, "FirstName"))
+        tbLastName.DataBindings.Add(New Binding("Text", ContactBindingSource, "LastName"))
+        tbJobTitle.DataBindings.Add(New Binding("Text", ContactBindingSource, "JobTitle"))
+    End Sub
+
+    Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
+        Me.DialogResult = DialogResult.OK
+        Me.Close()
+    End Sub
+
+    Private Sub Cancel_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cancel_Button.Click
+        Me.DialogResult = DialogResult.Cancel
+        Me.Close()
+    End Sub
+End Class

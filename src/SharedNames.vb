@@ -1,0 +1,49 @@
+''' <summary>
+''' The keys that NumericTextBox lets through. This class hides Microsoft.VisualBasic.ControlChars
+''' in the project, so it passes Back and Tab on and adds Space.
+''' </summary>
+Public Class ControlChars
+    Public Const Back As Char = Microsoft.VisualBasic.ControlChars.Back
+    Public Const Tab As Char = Microsoft.VisualBasic.ControlChars.Tab
+    Public Const Space As Char = " "c
+End Class
+
+''' <summary>
+''' The response types that DataGridViewResponsesBoolean shows, under its own names; the values
+''' are the Indicator.ResponseTypes codes that DetailIndicator hands it.
+''' </summary>
+Public Enum ResponseTypes As Integer
+    YesOrNo = Indicator.ResponseTypes.YesNo
+    ListNotExhaustive = Indicator.ResponseTypes.MultipleOptions
+    YesOrNoOrPartially = Indicator.ResponseTypes.MultipleResponse
+    MostOrLeastImportant = Indicator.ResponseTypes.MaxDiff
+End Enum
+
+''' <summary>
+''' frmLogFrame.TextSelected: nothing selected.
+''' </summary>
+Public Enum Selected As Integer
+    None = frmLogFrame.TextSelectionValues.SelectNothing
+End Enum
+
+''' <summary>
+''' The palettes of ucColorPaletteDialog.Type.
+''' </summary>
+Public Enum ColorPaletteType As Byte
+    Text = ucColorPaletteDialog.PaletteType.normal_colors
+    TextMarker = ucColorPaletteDialog.PaletteType.marker_colors
+End Enum
+
+''' <summary>
+''' The kinds of target group property (TargetGroupProperty.PropertyType) as the identification
+''' form names them.
+''' </summary>
+Public Class Target
+    Public Enum PropertyValueEnum As Integer
+        Text = TargetGroupProperty.PropertyTypes.Text
+        Number = TargetGroupProperty.PropertyTypes.Number
+        YesNo = TargetGroupProperty.PropertyTypes.YesNo
+        List = TargetGroupProperty.PropertyTypes.List
+        DateType = TargetGroupProperty.PropertyTypes.DateType
+    End Enum
+End Class

@@ -1,0 +1,224 @@
+Imports System.ComponentModel
+Imports System.Reflection
+Imports BrareDex.LogFramer
+
+''' <summary>
+''' The activity, resource and verification source detail panes, shown by frmLogFrame.ShowDetail
+''' for a selected cell of a small log frame in the main form's default instance, and the two
+''' dialogs that the purpose and indicator panes open.
+''' </summary>
+Public Class DetailsBTests
+
+    Private Shared Function MainForm() As frmLogFrame
+        Dim frm As frmLogFrame = BrareDex.LogFramer.My.MyProject.Forms.frmLogFrame
+        If Not frm.Visible Then frm.Show()
+        Application.DoEvents()
+        Return frm
+    End Function
+
+    ''' <summary>
+    ''' Puts a new log frame with one activity in the main form.
+    ''' </summary>
+    Private Shared Function NewLogFrame(ByVal frm As frmLogFrame, ByVal boolMeansBudget As Boolean) As LogFrame
+        BrareDex.LogFramer.My.MySettings.Default.setShowDetails = True
+        BrareDex.LogFramer.My.MySettings.Default.setShowMeansBudget = boolMeansBudget
+        frm.ClearUndo()
+        frm.LogFrame = New LogFrame
+        frm.dgLogFrame.LogFrame = frm.LogFrame
+        frm.LogFrame.AddNewStruct(LogFrame.SectionTypes.GoalsSection).SetText("Health improves")
+        frm.LogFrame.AddNewStruct(LogFrame.SectionTypes.ActivitiesSection).SetText("Dig wells")
+        Return frm.LogFrame
+    End Function
+
+    Private Shared Function FirstActivity(ByVal lf As LogFrame) As Activity
+        Return lf.Purposes(0).Outputs(0).Activities(0)
+    End Function
+
+    ''' <summary>
+    ''' Selects the cell of the given column in the first row that holds the object, as a click does,
+    ''' and shows its detail.
+    ''' </summary>
+    Private Shared Function SelectCell(ByVal frm As frmLogFrame, ByVal strColumn As String, ByVal obj As Object) As UserControl
+        frm.dgLogFrame.Reload()
+        With frm.dgLogFrame
+            For i As Integer = 0 To .Grid.Count - 1
+                Dim selRow As GridRow = .Grid(i)
+                If selRow.Struct Is obj Or selRow.Resource Is obj Or selRow.VerificationSource Is obj Then
+                    .CurrentCell = .Item(strColumn, i)
+                    Exit For
+                End If
+            Next
+        End With
+        frm.ShowDetail()
+        Return frm.CurrentDetail
+    End Function
+
+    Private Shared Sub Raise(ByVal ctl As Control, ByVal strMethod As String, ByVal e As EventArgs)
+        ctl.GetType.GetMethod(strMethod, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(ctl, New Object() {e})
+    End Sub
+
+    ''' <summary>
+    ''' What focus does when the user enters a control, writes in it and leaves it.
+    ''' </summary>
+    Private Shared Sub WriteInto(ByVal ctl As Control, ByVal strText As String)
+        Raise(ctl, "OnEnter", EventArgs.Empty)
+        ctl.Text = strText
+        Raise(ctl, "OnValidating", New CancelEventArgs)
+        Raise(ctl, "OnValidated", EventArgs.Empty)
+    End Sub
+
+    ''' <summary>
+    ''' Runs the user's part in the next dialog of type T that opens, while the caller shows it.
+    ''' </summary>
+    Private Shared Function UserInDialog(Of T As Form)(ByVal actUser As Action(Of T)) As Timer
+        Dim tmrUser As New Timer
+        tmrUser.Interval = 100
+        AddHandler tmrUser.Tick, Sub()
+                                     For Each frmOpen As Form In Application.OpenForms
+                                         If TypeOf frmOpen Is T Then
+                                             tmrUser.Stop()
+                                             actUser(CType(frmOpen, T))
+                                             Exit For
+                                         End If
+                                     Next
+                                 End Sub
+        tmrUser.Start()
+        Return tmrUser
+    End Function
+
+    <Fact>
+    Public Sub ActivityDetail_DurationEdit_MovesEndDate_AndIsUndone()
+        Dim frm As frmLogFrame = MainForm()
+        Dim lf As LogFrame = NewLogFrame(frm, False)
+        Dim objActivity As Activity = FirstActivity(lf)
+        objActivity.StartDate = New Date(2026, 3, 1)
+        objActivity.DurationUnit = 2 'weeks
+
+        Dim detail As DetailActivity = SelectCell(frm, "StructRTF", objActivity)
+        Assert.Equal("DetailActivity", detail.Name)
+        Assert.Equal(New Date(2026, 3, 1), detail.ntbStartDate.Value)
+
+        WriteInto(detail.ntbDuration, "2")
+        Assert.Equal(2, objActivity.Duration)
+        Assert.Equal(New Date(2026, 3, 15), objActivity.ExactEndDate)
+
+        frm.Undo(0)
+        Assert.Equal(0, objActivity.Duration)
+        Assert.Equal("0", detail.ntbDuration.Text)
+    End Sub
+
+    <Fact>
+    Public Sub ActivityDetail_ReferenceMoments_LeaveOutTheActivityItself()
+        Dim frm As frmLogFrame = MainForm()
+        Dim lf As LogFrame = NewLogFrame(frm, False)
+        Dim objActivity As Activity = FirstActivity(lf)
+        Dim objOther As Activity = lf.AddNewStruct(LogFrame.SectionTypes.ActivitiesSection)
+
+        Dim detail As DetailActivity = SelectCell(frm, "StructRTF", objActivity)
+        Dim lstIds As New List(Of Object)
+        For Each objPair As IdValuePair In detail.cmbGuidReferenceMoment.Items
+            lstIds.Add(objPair.Id)
+        Next
+        Assert.DoesNotContain(CType(objActivity.Guid, Object), lstIds)
+        Assert.Contains(CType(objOther.Guid, Object), lstIds)
+    End Sub
+
+    <Fact>
+    Public Sub VerificationSourceDetail_FrequencyEdit_ReachesSource_AndIsUndone()
+        Dim frm As frmLogFrame = MainForm()
+        Dim lf As LogFrame = NewLogFrame(frm, False)
+        Dim objIndicator As New Indicator("Wells in use")
+        lf.Purposes(0).Outputs(0).Indicators.Add(objIndicator)
+        Dim objSource As New VerificationSource("Survey")
+        objIndicator.VerificationSources.Add(objSource)
+
+        Dim detail As DetailVerificationSource = SelectCell(frm, "VerRTF", objSource)
+        Assert.Equal("DetailVerificationSource", detail.Name)
+
+        WriteInto(detail.tbFrequency, "Monthly")
+        Assert.Equal("Monthly", objSource.Frequency)
+
+        frm.Undo(0)
+        Assert.Equal("", objSource.Frequency & "")
+    End Sub
+
+    <Fact>
+    Public Sub ResourceDetail_BudgetItemEdit_ReachesItem_AndIsUndone()
+        Dim frm As frmLogFrame = MainForm()
+        Dim lf As LogFrame = NewLogFrame(frm, True)
+        Dim objResource As New Resource("Pumps")
+        FirstActivity(lf).Resources.Add(objResource)
+        Dim objItem As New BudgetItem("Hand pump")
+        objItem.Number = 2
+        objItem.NumberUnit = "pieces"
+        objResource.BudgetItems.Add(objItem)
+
+        Dim detail As DetailResource = SelectCell(frm, "IndRTF", objResource)
+        Assert.Equal("DetailResource", detail.Name)
+        Dim dgv As DataGridViewBudgetItems = detail.dgvBudgetItems
+        Assert.Equal(2, dgv.RowCount)
+
+        ' The user clicks the quantity of the first item, types 5 and leaves the row.
+        Dim intColumn As Integer = dgv.Columns("NumberField").Index
+        dgv.CurrentCell = dgv.Item(intColumn, 0)
+        Raise(dgv, "OnCellClick", New DataGridViewCellEventArgs(intColumn, 0))
+        dgv.Item(intColumn, 0).Value = "5"
+        Raise(dgv, "OnRowValidated", New DataGridViewCellEventArgs(intColumn, 0))
+        Assert.Equal(5.0!, objItem.Number)
+
+        frm.Undo(0)
+        Assert.Equal(2.0!, objItem.Number)
+        Assert.Equal("2", dgv.Item(intColumn, 0).Value)
+    End Sub
+
+    <Fact>
+    Public Sub ResponseClassValuesDialog_ValueEdit_ReachesClass_AndIsUndone()
+        Dim frm As frmLogFrame = MainForm()
+        NewLogFrame(frm, False)
+        Dim objClasses As New ResponseClasses
+        objClasses.Add(New ResponseClass("Yes"))
+        objClasses.Add(New ResponseClass("No"))
+
+        Dim dlg As New DialogResponseClassValues(objClasses)
+        dlg.Show()
+        With dlg.dgvClassValues
+            .CurrentCell = .Item("Value", 1)
+            .BeginEdit(False)
+            .EditingControl.Text = "3"
+            .EndEdit()
+        End With
+        dlg.Close()
+        Assert.Equal(3.0!, objClasses(1).Value)
+
+        frm.Undo(0)
+        Assert.Equal(0.0!, objClasses(1).Value)
+    End Sub
+
+    <Fact>
+    Public Sub TargetGroupPropertyDialog_NewListProperty_IsAddedWithItsValues()
+        Dim frm As frmLogFrame = MainForm()
+        NewLogFrame(frm, False)
+        Dim lvProperties As New ListViewTargetGroupProperties
+        lvProperties.TargetGroupProperties = New TargetGroupProperties
+
+        Dim tmrUser As Timer = UserInDialog(Of DialogTargetGroupProperty)( _
+            Sub(dlg)
+                WriteInto(dlg.tbPropertyName, "Crop")
+                Raise(dlg.cmbPropertyType, "OnEnter", EventArgs.Empty)
+                dlg.cmbPropertyType.SelectedIndex = TargetGroupProperty.PropertyTypes.List
+                Raise(dlg.cmbPropertyType, "OnValidating", New CancelEventArgs)
+                Raise(dlg.cmbPropertyType, "OnValidated", EventArgs.Empty)
+                dlg.tbPropertyValues.Lines = New String() {"Maize", "", "Beans"}
+                dlg.OK_Button.PerformClick()
+            End Sub)
+        lvProperties.NewTargetGroupPropertyDetails()
+        tmrUser.Dispose()
+
+        Assert.Equal(1, lvProperties.TargetGroupProperties.Count)
+        Dim objProperty As TargetGroupProperty = lvProperties.TargetGroupProperties(0)
+        Assert.Equal("Crop", objProperty.PropertyName)
+        Assert.Equal(CInt(TargetGroupProperty.PropertyTypes.List), objProperty.PropertyType)
+        Assert.Equal(New String() {"Maize", "Beans"}, objProperty.PropertyValues.ToArray)
+    End Sub
+
+End Class
