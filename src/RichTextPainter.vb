@@ -36,6 +36,19 @@ Public Class RichTextPainter
     Private boolAllTextPainted As Boolean
 
     ''' <summary>
+    ''' Nothing is read as an empty text, as the .NET Framework's RichTextBox does (Mono's throws).
+    ''' </summary>
+    Public Shadows Property Rtf() As String
+        Get
+            Return MyBase.Rtf
+        End Get
+        Set(ByVal value As String)
+            If value Is Nothing Then value = ""
+            MyBase.Rtf = value
+        End Set
+    End Property
+
+    ''' <summary>
     ''' Links to related DataGridView control
     ''' </summary>
     Private strDataGridViewName As String
