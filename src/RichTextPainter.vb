@@ -49,6 +49,23 @@ Public Class RichTextPainter
     End Property
 
     ''' <summary>
+    ''' Mono's RichTextBox fails to read the font at the very end of the text, where the .NET
+    ''' Framework's gives the font there; the control's font stands in for it.
+    ''' </summary>
+    Public Shadows Property SelectionFont() As Font
+        Get
+            Try
+                Return MyBase.SelectionFont
+            Catch ex As NullReferenceException
+                Return Me.Font
+            End Try
+        End Get
+        Set(ByVal value As Font)
+            MyBase.SelectionFont = value
+        End Set
+    End Property
+
+    ''' <summary>
     ''' Links to related DataGridView control
     ''' </summary>
     Private strDataGridViewName As String
@@ -264,7 +281,7 @@ Public Class RichTextPainter
             objFormat.LineAlignment = StringAlignment.Near
 
             'Check each character starting from FirstCharacter and loop until the end of the text
-            For intIndex As Integer = FirstCharacter To TextLength
+            For intIndex As Integer = FirstCharacter To TextLength - 1
 
                 'Get line number of current character index
                 intCurrentLine = GetLineFromCharIndex(intIndex)
