@@ -27,4 +27,13 @@ Public Class DataGridViewBaseClass
         End Set
     End Property
 
+    ''' <summary>
+    ''' The grids commit a row the user has edited in OnRowValidated. Mono's DataGridView never
+    ''' raises RowValidated; there it follows RowLeave, which comes after the edited value is pushed.
+    ''' </summary>
+    Protected Overrides Sub OnRowLeave(ByVal e As DataGridViewCellEventArgs)
+        MyBase.OnRowLeave(e)
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then OnRowValidated(e)
+    End Sub
+
 End Class

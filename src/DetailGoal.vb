@@ -21,8 +21,10 @@ Public Class DetailGoal
 
         tbProjectTitle.DataBindings.Add("Text", ProjectBindingSource, "ProjectTitle")
 
-        Dim bndStartDate As Binding = ntbStartDate.DataBindings.Add("Value", ProjectBindingSource, "StartDate")
+        ' The handler is attached before the binding is added, which shows the value at once.
+        Dim bndStartDate As New Binding("Value", ProjectBindingSource, "StartDate")
         AddHandler bndStartDate.Format, AddressOf StartDate_Format
+        ntbStartDate.DataBindings.Add(bndStartDate)
 
         ntbDuration.DataBindings.Add("Text", ProjectBindingSource, "Duration")
 

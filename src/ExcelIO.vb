@@ -165,13 +165,14 @@ Public Class ExcelIO
     End Function
 
     ''' <summary>
-    ''' Plain text of an RTF text; Nothing or "" gives "".
+    ''' Plain text of an RTF text, without a line break at its end (Mono's RichTextBox ends the
+    ''' last paragraph with one); Nothing or "" gives "".
     ''' </summary>
     Friend Shared Function GetText(ByVal strRtf As String) As String
         If strRtf = "" Then Return ""
         Dim objRtp As New RichTextPainter
         objRtp.Rtf = strRtf
-        Return objRtp.Text
+        Return objRtp.Text.TrimEnd(CChar(vbCr), CChar(vbLf))
     End Function
 
 End Class

@@ -22,7 +22,10 @@ Public Class GridRows
     End Property
 
     ''' <summary>
-    ''' An index out of range gives Nothing instead of throwing.
+    ''' An index out of range gives Nothing instead of throwing. The grid sets a row here when the
+    ''' user's edit of it is committed: when text was typed in it (RowModifyIndex), the items it
+    ''' made can need rows that are not there yet (the next empty row, the new numbering), so the
+    ''' grid is reloaded once the commit is over.
     ''' </summary>
     Default Public Property Item(ByVal index As Integer) As GridRow
         Get
@@ -35,6 +38,7 @@ Public Class GridRows
         Set(ByVal value As GridRow)
             value.GridRows = Me
             List.Item(index) = value
+            If Datagridview.RowModifyIndex > -1 And Datagridview.IsHandleCreated Then Datagridview.BeginInvoke(New MethodInvoker(AddressOf Datagridview.Reload))
         End Set
     End Property
 

@@ -86,17 +86,17 @@ Public Class WordIO
                 selPurpose = objLogFrame.GetParentOf(CType(selStruct, Output))
             End If
             If My.Settings.setPrintIndShowPurpose And selPurpose IsNot Nothing Then
-                AddParagraph(wdDoc, objLogFrame.StructName(1) & " " & objLogFrame.GetStructSortNumber(selPurpose) & ": " & selPurpose.Text)
+                AddParagraph(wdDoc, objLogFrame.StructName(1) & " " & objLogFrame.GetStructSortNumber(selPurpose) & ": " & ExcelIO.GetText(selPurpose.RTF))
             End If
             If My.Settings.setPrintIndShowOutput And selOutput IsNot Nothing Then
-                AddParagraph(wdDoc, objLogFrame.StructName(2) & " " & objLogFrame.GetStructSortNumber(selOutput) & ": " & selOutput.Text)
+                AddParagraph(wdDoc, objLogFrame.StructName(2) & " " & objLogFrame.GetStructSortNumber(selOutput) & ": " & ExcelIO.GetText(selOutput.RTF))
             End If
-            AddParagraph(wdDoc, objLogFrame.StructName(selStruct.Section - 1) & " " & strSortNumber & ": " & selStruct.Text)
+            AddParagraph(wdDoc, objLogFrame.StructName(selStruct.Section - 1) & " " & strSortNumber & ": " & ExcelIO.GetText(selStruct.RTF))
 
             For i As Integer = 0 To selStruct.Indicators.Count - 1
                 Dim selIndicator As Indicator = selStruct.Indicators(i)
 
-                AddParagraph(wdDoc, "Indicator " & strSortNumber & "." & (i + 1).ToString & ": " & selIndicator.Text)
+                AddParagraph(wdDoc, "Indicator " & strSortNumber & "." & (i + 1).ToString & ": " & ExcelIO.GetText(selIndicator.RTF))
                 ExportIndicatorsToNewDocument_Responses(wdDoc, selIndicator)
             Next
         Next

@@ -89,6 +89,17 @@ Public Class CodesTests
         Return UserInWindow(Function(f) f.GetType.Name.Contains("MessageBox"), Sub(f) f.DialogResult = DialogResult.OK)
     End Function
 
+    ''' <summary>
+    ''' Shows the list control on a form of its own, as DialogOrganisation does.
+    ''' </summary>
+    Private Shared Function Shown(Of T As Control)(ByVal ctl As T) As T
+        Dim frmHost As New Form
+        frmHost.Controls.Add(ctl)
+        frmHost.Show()
+        Application.DoEvents()
+        Return ctl
+    End Function
+
     <Fact>
     Public Sub AddressAddedInOrganisationList_IsUndoneByUndoAddress()
         Dim frm As frmLogFrame = MainForm()
@@ -128,7 +139,7 @@ Public Class CodesTests
         objOrganisation.Emails.Add(objFirst)
         objOrganisation.Emails.Add(objSecond)
 
-        Dim lvEmails As New ucListViewEmails
+        Dim lvEmails As ucListViewEmails = Shown(New ucListViewEmails)
         lvEmails.Emails = objOrganisation.Emails
         lvEmails.Items(0).Selected = True
         Using tmrUser As Timer = UserConfirms()
@@ -150,7 +161,7 @@ Public Class CodesTests
         objOrganisation.Name = "Aqua"
         lf.Partners.Add(objOrganisation)
 
-        Dim lvPartners As New ListViewPartners
+        Dim lvPartners As ListViewPartners = Shown(New ListViewPartners)
         lvPartners.Organisations = lf.Partners
         lvPartners.Items(0).Selected = True
         Using tmrUser As Timer = UserConfirms()
@@ -164,18 +175,17 @@ Public Class CodesTests
     End Sub
 
     <Fact>
-    Public Sub ResponseAddedInYesNoGrid_IsUndoneByUndoResponse()
+    Public Sub ResponseAddedInBooleanGrid_IsUndoneByUndoResponse()
         Dim frm As frmLogFrame = MainForm()
         Dim lf As LogFrame = NewLogFrame(frm)
         Dim objIndicator As Indicator = lf.Goals(0).Indicators(0)
-        objIndicator.ResponseType = 20 'yes/no
+        objIndicator.ResponseType = 31 'most or least important
 
         Dim detail As DetailIndicator = SelectCell(frm, "IndRTF", objIndicator)
         Dim dgvBoolean As DataGridViewResponsesBoolean = detail.dgvResponses
-        Dim intYes As Integer = dgvBoolean.Columns("Yes").Index
 
-        ' The user ticks "Yes" in the grid's new row.
-        Dim e As New DataGridViewCellValueEventArgs(intYes, objIndicator.Responses.Count)
+        ' The user ticks "Most important" in the grid's new row.
+        Dim e As New DataGridViewCellValueEventArgs(0, objIndicator.Responses.Count)
         e.Value = True
         Raise(dgvBoolean, "OnCellValuePushed", e)
         Assert.Equal(1, objIndicator.Responses.Count)
@@ -219,7 +229,7 @@ Public Class CodesTests
         Dim objGoal As Goal = lf.Goals(0)
 
         DeleteGoalCell(frm, lf, "Yes_Button")
-        Assert.DoesNotContain(objGoal, lf.Goals.Cast(Of Goal))
+        Assert.False(lf.Goals.Contains(objGoal))
 
         frm.Undo(0)
         Assert.Same(objGoal, lf.Goals(0))

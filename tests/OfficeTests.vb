@@ -7,18 +7,25 @@ Public Class OfficeTests
     Implements IDisposable
 
     Private ReadOnly strOfficeDir As String
-    Private ReadOnly frmMain As frmLogFrame
 
     Public Sub New()
         strOfficeDir = Path.Combine(Path.GetTempPath(), "logframer-office-" & Guid.NewGuid.ToString("N"))
         Directory.CreateDirectory(strOfficeDir)
         Environment.SetEnvironmentVariable("LOGFRAMER_OFFICE_DIR", strOfficeDir)
-
-        frmMain = BrareDex.LogFramer.My.MyProject.Forms.frmLogFrame
-        frmMain.Show()
-        frmMain.LogFrame = SmallLogFrame()
-        frmMain.dgLogFrame.Reload()
     End Sub
+
+    ''' <summary>
+    ''' The default instance that the program's own code reaches as frmLogFrame, showing the small
+    ''' log frame. Default instances are kept per thread, so each test takes it itself.
+    ''' </summary>
+    Private Shared Function MainForm() As frmLogFrame
+        Dim frm As frmLogFrame = BrareDex.LogFramer.My.MyProject.Forms.frmLogFrame
+        If Not frm.Visible Then frm.Show()
+        frm.LogFrame = SmallLogFrame()
+        frm.dgLogFrame.Reload()
+        Application.DoEvents()
+        Return frm
+    End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Environment.SetEnvironmentVariable("LOGFRAMER_OFFICE_DIR", Nothing)
@@ -62,6 +69,7 @@ Public Class OfficeTests
         purpose1.Assumptions.Add(New Assumption(GetRtf("Nets are not sold on")))
         purpose1.Assumptions.Add(New Assumption(GetRtf("Prices stay stable")))
         ind = New Indicator(GetRtf("Number of nurses trained"))
+        ind.Responses.Add(New Response(GetRtf("Nurses of rural clinics"), "", "", "", 0, ""))
         ind.VerificationSources.Add(New VerificationSource(GetRtf("Attendance lists")))
         output2.Indicators.Add(ind)
         output2.Assumptions.Add(New Assumption(GetRtf("Nurses stay in their posts")))
@@ -112,6 +120,7 @@ Public Class OfficeTests
 
     <Fact>
     Public Sub ExportLogFrameToExcel_WritesEveryCell()
+        Dim frmMain As frmLogFrame = MainForm()
         frmMain.ToolStripMenuItemExportLfToExcel.PerformClick()
 
         AssertHasTexts(OfficeFileText(), FrameTexts)
@@ -119,6 +128,7 @@ Public Class OfficeTests
 
     <Fact>
     Public Sub ExportLogFrameToWord_WritesEveryCell()
+        Dim frmMain As frmLogFrame = MainForm()
         WhenShown(Of DialogExportToWord)(Sub(dlg) dlg.OK_Button.PerformClick())
         frmMain.ToolStripMenuItemExportLfToWord.PerformClick()
 
@@ -127,21 +137,24 @@ Public Class OfficeTests
 
     <Fact>
     Public Sub ExportIndicatorsToWord_WritesTheChosenSectionsIndicators()
+        Dim frmMain As frmLogFrame = MainForm()
         WhenShown(Of DialogExportToWordIndicators)(Sub(dlg)
                                                        dlg.cmbPrintLevel.SelectedIndex = DialogExportToWordIndicators.SectionNames.SelectOutputs
                                                        dlg.chkPrintPurpose.Checked = True
+                                                       dlg.chkPrintResponse.Checked = True
                                                        dlg.OK_Button.PerformClick()
                                                    End Sub)
         frmMain.ToolStripMenuItemExportIndicatorsToWord.PerformClick()
 
         Dim strFile As String = OfficeFileText()
-        AssertHasTexts(strFile, {"Nurses are trained", "Number of nurses trained", "Clinics treat fever early"})
+        AssertHasTexts(strFile, {"Nurses are trained", "Number of nurses trained", "Clinics treat fever early", "Nurses of rural clinics"})
         Assert.DoesNotContain("Child mortality rate", strFile)
         Assert.DoesNotContain("Share of families using nets", strFile)
     End Sub
 
     <Fact>
     Public Sub ExportPmfToExcel_WritesResultsIndicatorsAndSources()
+        Dim frmMain As frmLogFrame = MainForm()
         frmMain.ToolStripMenuItemExportPmfToExcel.PerformClick()
 
         AssertHasTexts(OfficeFileText(), {"Fewer children die of malaria", "Child mortality rate", "Hospital records", _
@@ -150,6 +163,7 @@ Public Class OfficeTests
 
     <Fact>
     Public Sub ExportPmfToWord_WritesResultsIndicatorsAndSources()
+        Dim frmMain As frmLogFrame = MainForm()
         frmMain.ToolStripMenuItemExportPmfToWord.PerformClick()
 
         AssertHasTexts(OfficeFileText(), {"Fewer children die of malaria", "Child mortality rate", "Hospital records", _
@@ -158,6 +172,7 @@ Public Class OfficeTests
 
     <Fact>
     Public Sub ExportRiskRegisterToExcel_WritesEveryAssumption()
+        Dim frmMain As frmLogFrame = MainForm()
         frmMain.ToolStripMenuItemExportRiskRegisterToExcel.PerformClick()
 
         AssertHasTexts(OfficeFileText(), {"Nets are not sold on", "Prices stay stable", "Nurses stay in their posts"})
@@ -165,6 +180,7 @@ Public Class OfficeTests
 
     <Fact>
     Public Sub ExportRiskRegisterToWord_WritesEveryAssumption()
+        Dim frmMain As frmLogFrame = MainForm()
         frmMain.ToolStripMenuItemExportRiskRegisterToWord.PerformClick()
 
         AssertHasTexts(OfficeFileText(), {"Nets are not sold on", "Prices stay stable", "Nurses stay in their posts"})
@@ -206,11 +222,10 @@ Public Class OfficeTests
 
     <Fact>
     Public Sub ImportFromExcel_GivesBackTheExportedFrame()
+        Dim frmMain As frmLogFrame = MainForm()
         Dim lstExported As List(Of String) = Describe(frmMain.LogFrame)
         frmMain.ToolStripMenuItemExportLfToExcel.PerformClick()
         Dim strWorkbook As String = Directory.GetFiles(strOfficeDir)(0)
-        frmMain.LogFrame = New LogFrame
-        frmMain.dgLogFrame.Reload()
 
         WhenShown(Of DialogImportFromExcel)(Sub(dlg)
                                                 dlg.FileName = strWorkbook
