@@ -399,7 +399,7 @@ Public Class DataGridViewBudgetItems
                 .NewValue = obtnew
                 .OldValue = Nothing
                 .Parent = Me.BudgetItems
-                .Index = 0
+                .Index = Me.BudgetItems.Count - 1
                 .PropertyName = ""
             End With
             frmLogFrame.AddToUndoList()

@@ -122,7 +122,7 @@ Public Class ListViewKeyMoments
                 Me.KeyMoments.Add(objKeyMoment)
 
                 With frmLogFrame
-                    .SetUndoBuffer(objKeyMoment.Guid, LogFrame.ObjectTypes.KeyMoment, objKeyMoment.Description, 16, objKeyMoment, Nothing, Me.KeyMoments, 0, "")
+                    .SetUndoBuffer(objKeyMoment.Guid, LogFrame.ObjectTypes.KeyMoment, objKeyMoment.Description, 16, objKeyMoment, Nothing, Me.KeyMoments, Me.KeyMoments.IndexOf(objKeyMoment), "")
                     .AddToUndoList()
                 End With
             End If

@@ -124,7 +124,7 @@ Public Class ListViewPartners
                 objOrganisationNew = frmPartner.Organisation
                 Me.Organisations.Add(objOrganisationNew)
                 ' Set undo buffer
-                frmLogFrame.SetUndoBuffer(objOrganisationNew.Guid, LogFrameHelper.OBJ_TYPE.ORGANISATION, "Organisation " & objOrganisationNew.Name, LogFrameHelper.OP_TYPE.OBJ_ADD, objOrganisationNew, Nothing, Nothing, 0, "")
+                frmLogFrame.SetUndoBuffer(objOrganisationNew.Guid, LogFrameHelper.OBJ_TYPE.ORGANISATION, "Organisation " & objOrganisationNew.Name, LogFrameHelper.OP_TYPE.OBJ_ADD, objOrganisationNew, Nothing, Me.Organisations, Me.Organisations.IndexOf(objOrganisationNew), "")
                 frmLogFrame.AddToUndoList()
             Else
                 selOrganisation = frmPartner.Organisation

@@ -178,9 +178,9 @@ Partial Public Class ListViewTargetGroupProperties
 
                 'BUFFER VALUE FOR UNDO
                 With frmLogFrame
-                    ' For an addition the undo entry is buffered after Add, with 0 passed as the
-                    ' index.
-                    .SetUndoBuffer(objNewTargetGroupProperty.Guid, ObjectType.TargetGroupProperty, objNewTargetGroupProperty.PropertyName, 16, objNewTargetGroupProperty, Nothing, TargetGroupProperties, 0, "")
+                    ' For an addition the undo entry is buffered after Add, so IndexOf gives the
+                    ' position that a redo puts it back at.
+                    .SetUndoBuffer(objNewTargetGroupProperty.Guid, ObjectType.TargetGroupProperty, objNewTargetGroupProperty.PropertyName, 16, objNewTargetGroupProperty, Nothing, TargetGroupProperties, TargetGroupProperties.IndexOf(objNewTargetGroupProperty), "")
                     .AddToUndoList()
                 End With
 

@@ -63,7 +63,7 @@ Public Class ListViewTargetGroups
         Me.TargetGroups.Add(objTargetGroup)
 
         With frmLogFrame
-            .SetUndoBuffer(objTargetGroup.Guid, LogFrame.ObjectTypes.TargetGroup, objTargetGroup.Name, 16, objTargetGroup, Nothing, Me.TargetGroups, 0, "")
+            .SetUndoBuffer(objTargetGroup.Guid, LogFrame.ObjectTypes.TargetGroup, objTargetGroup.Name, 16, objTargetGroup, Nothing, Me.TargetGroups, Me.TargetGroups.IndexOf(objTargetGroup), "")
             .AddToUndoList()
         End With
 

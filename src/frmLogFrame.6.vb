@@ -450,13 +450,13 @@ Partial Public Class frmLogFrame
 
   ''' <summary>
   ''' PropertyName names a LogFrame property. An unknown name makes GetProperty return Nothing and
-  ''' nothing is set. The value is assigned without any type conversion.
+  ''' nothing is set. The value is converted to the property's type as Undo_SetPropertyValue does.
   ''' </summary>
   Private Function Undo_LogFrame(ByVal selUndoListItem As UndoListItem) As Boolean
     If selUndoListItem.PropertyName <> "" Then
       Dim PropInfo As Reflection.PropertyInfo = GetType(LogFrame).GetProperty(selUndoListItem.PropertyName)
 
-      If PropInfo IsNot Nothing Then PropInfo.SetValue(LogFrame, selUndoListItem.OldValue, Nothing)
+      Undo_SetPropertyValue(PropInfo, LogFrame, selUndoListItem.OldValue)
       ' Refreshes the goal detail's project fields so they show the restored value.
       If TypeOf NewDetail Is DetailGoal Then DirectCast(NewDetail, DetailGoal).ProjectBindingSource.ResetBindings(False)
 
@@ -475,7 +475,7 @@ Partial Public Class frmLogFrame
     If selRedoListItem.PropertyName <> "" Then
       Dim PropInfo As Reflection.PropertyInfo = GetType(LogFrame).GetProperty(selRedoListItem.PropertyName)
 
-      If PropInfo IsNot Nothing Then PropInfo.SetValue(LogFrame, selRedoListItem.NewValue, Nothing)
+      Undo_SetPropertyValue(PropInfo, LogFrame, selRedoListItem.NewValue)
       If TypeOf NewDetail Is DetailGoal Then DirectCast(NewDetail, DetailGoal).ProjectBindingSource.ResetBindings(False)
 
       'Extra instruction in case the PropertyName is the project duration

@@ -323,12 +323,12 @@ Partial Public Class frmLogFrame
                 Case UndoActions.AddResponse, UndoActions.NewResponse
                     Dim selIndicator As Indicator = CType(selRedoListItem.Parent, Indicator)
                     If selIndicator IsNot Nothing Then
-                        selIndicator.Responses.Remove(newResponse)
+                        selIndicator.Responses.Add(CType(selRedoListItem.NewValue, Response))
                     End If
                 Case UndoActions.DeleteResponse
                     AddResponses = CType(selRedoListItem.Parent, Responses)
                     index = selRedoListItem.Index
-                    AddResponses.Insert(index, CType(selRedoListItem.NewValue, Response))
+                    AddResponses.Remove(newResponse)
                 Case UndoActions.REmoveIntegerResponse, UndoActions.AddIntegerResponse, UndoActions.TransferIntegerResponse, UndoActions.AddResponseClass, UndoActions.RemoveResponseClass
                     newResponse.IntegerResponses.RevertValues()
             End Select
@@ -403,11 +403,11 @@ Partial Public Class frmLogFrame
 
         If selRedoListItem.PropertyName = "" Then
             Select Case selRedoListItem.ActionIndex
-                Case UndoActions.AddBooleanResponse
+                Case UndoActions.RemoveBooleanResponse
                     BooleanResponses = CType(selRedoListItem.Parent, BooleanResponses)
                     index = selRedoListItem.Index
                     BooleanResponses.RemoveAt(selRedoListItem.Index)
-                Case UndoActions.RemoveBooleanResponse
+                Case UndoActions.AddBooleanResponse
                     BooleanResponses = CType(selRedoListItem.Parent, BooleanResponses)
                     index = selRedoListItem.Index
                     BooleanResponses.Insert(index, CType(selRedoListItem.NewValue, BooleanResponse))
@@ -481,11 +481,11 @@ Partial Public Class frmLogFrame
 
         If selRedoListItem.PropertyName = "" Then
             Select Case selRedoListItem.ActionIndex
-                Case UndoActions.AddIntegerResponse
+                Case UndoActions.RemoveIntegerResponse
                     IntegerResponses = CType(selRedoListItem.Parent, IntegerResponses)
                     index = selRedoListItem.Index
                     IntegerResponses.RemoveAt(selRedoListItem.Index)
-                Case UndoActions.RemoveIntegerResponse
+                Case UndoActions.AddIntegerResponse
                     IntegerResponses = CType(selRedoListItem.Parent, IntegerResponses)
                     index = selRedoListItem.Index
                     IntegerResponses.Insert(index, CType(selRedoListItem.NewValue, IntegerResponse))
@@ -547,12 +547,12 @@ Partial Public Class frmLogFrame
     Private Function Redo_ResponseClass(ByVal selRedoListItem As UndoListItem) As Boolean
         If selRedoListItem.PropertyName = "" Then
             Select Case selRedoListItem.ActionIndex
-                Case UndoActions.AddResponseClass
+                Case UndoActions.RemoveResponseClass
                     Dim currentResponseClasses As Indicator = DirectCast(selRedoListItem.Parent, Indicator)
                     If currentResponseClasses IsNot Nothing Then
                         currentResponseClasses.ResponseClasses.RemoveAt(selRedoListItem.Index)
                     End If
-                Case UndoActions.RemoveResponseClass
+                Case UndoActions.AddResponseClass
                     Dim currentResponseClasses As Indicator = DirectCast(selRedoListItem.Parent, Indicator)
                     Dim index As Integer = selRedoListItem.Index
                     currentResponseClasses.ResponseClasses.Insert(index, CType(selRedoListItem.NewValue, ResponseClass))
@@ -685,12 +685,12 @@ Partial Public Class frmLogFrame
 
         If selRedoListItem.PropertyName = "" Then
             Select Case selRedoListItem.ActionIndex
-                Case UndoActions.AddOrganisaion, UndoActions.NewOrganisation
+                Case UndoActions.RemoveOrganisaion, UndoActions.DeleteOrganisation
                     LogFrame.Partners.Remove(newOrganisation)
                     If NewDetail.GetType Is GetType(DetailGoal) Then
                         DirectCast(NewDetail, DetailGoal).lvPartners.LoadItems()
                     End If
-                Case UndoActions.RemoveOrganisaion, UndoActions.DeleteOrganisation
+                Case UndoActions.AddOrganisaion, UndoActions.NewOrganisation
                     AddOrganisations = CType(selRedoListItem.Parent, Organisations)
                     index = selRedoListItem.Index
                     AddOrganisations.Insert(index, CType(selRedoListItem.NewValue, Organisation))
@@ -751,12 +751,12 @@ Partial Public Class frmLogFrame
 
         If selRedoListItem.PropertyName = "" Then
             Select Case selRedoListItem.ActionIndex
-                Case UndoActions.AddContact, UndoActions.NewContact
+                Case UndoActions.RemoveContact, UndoActions.DeleteContact
                     AddContacts = CType(selRedoListItem.Parent, Contacts)
                     If AddContacts IsNot Nothing Then
                         AddContacts.Remove(newContact)
                     End If
-                Case UndoActions.RemoveContact, UndoActions.DeleteContact
+                Case UndoActions.AddContact, UndoActions.NewContact
                     AddContacts = CType(selRedoListItem.Parent, Contacts)
                     index = selRedoListItem.Index
                     AddContacts.Insert(index, CType(selRedoListItem.NewValue, Contact))
@@ -823,7 +823,7 @@ Partial Public Class frmLogFrame
 
         If selRedoListItem.PropertyName = "" Then
             Select Case selRedoListItem.ActionIndex
-                Case UndoActions.AddAddress, UndoActions.NewAddress
+                Case UndoActions.RemoveAddress, UndoActions.DeleteAddress
                     AddAddresses = CType(selRedoListItem.Parent, Addresses)
                     If AddAddresses IsNot Nothing Then
                         AddAddresses.Remove(newAddress)
@@ -831,7 +831,7 @@ Partial Public Class frmLogFrame
                             DirectCast(NewDetail, DetailGoal).lvPartners.LoadItems()
                         End If
                     End If
-                Case UndoActions.RemoveAddress, UndoActions.DeleteAddress
+                Case UndoActions.AddAddress, UndoActions.NewAddress
                     AddAddresses = CType(selRedoListItem.Parent, Addresses)
                     index = selRedoListItem.Index
                     AddAddresses.Insert(index, CType(selRedoListItem.NewValue, Address))
@@ -899,7 +899,7 @@ Partial Public Class frmLogFrame
 
         If selRedoListItem.PropertyName = "" Then
             Select Case selRedoListItem.ActionIndex
-                Case UndoActions.AddTelephoneNumber, UndoActions.NewTelephoneNumber
+                Case UndoActions.RemoveTelephoneNumber, UndoActions.DeleteTelephoneNumber
                     AddTelephoneNumbers = CType(selRedoListItem.Parent, TelephoneNumbers)
                     If AddTelephoneNumbers IsNot Nothing Then
                         AddTelephoneNumbers.Remove(newTelephoneNumber)
@@ -907,7 +907,7 @@ Partial Public Class frmLogFrame
                             DirectCast(NewDetail, DetailGoal).lvPartners.LoadItems()
                         End If
                     End If
-                Case UndoActions.RemoveTelephoneNumber, UndoActions.DeleteTelephoneNumber
+                Case UndoActions.AddTelephoneNumber, UndoActions.NewTelephoneNumber
                     AddTelephoneNumbers = CType(selRedoListItem.Parent, TelephoneNumbers)
                     index = selRedoListItem.Index
                     AddTelephoneNumbers.Insert(index, CType(selRedoListItem.NewValue, TelephoneNumber))

@@ -70,8 +70,8 @@ Partial Public Class frmLogFrame
     End Function
 
     ''' <summary>
-    ''' Applies NewValue where Undo_Email applies OldValue. The Removed branch takes the item out of
-    ''' its parent list here as well.
+    ''' Applies NewValue where Undo_Email applies OldValue. A redone addition (Removed) puts NewValue
+    ''' back at Index; a redone deletion (Deleted) takes the item out of its parent list again.
     ''' </summary>
     Private Function Redo_Email(selRedoListItem As UndoListItem) As Boolean
         Dim selEmail As Email = LogFrame.GetEmailByGuid(selRedoListItem.Guid)
@@ -83,14 +83,14 @@ Partial Public Class frmLogFrame
         If selRedoListItem.PropertyName = "" Then
             ' this is a remove action 
             Select Case selRedoListItem.ActionIndex
-                Case UndoActionKey.Removed
+                Case UndoActionKey.Deleted
                     ParentEmailList = CType(selRedoListItem.Parent, Emails)
                     If ParentEmailList Is Nothing Then Exit Function
                     ParentEmailList.Remove(selEmail)
                     If NewDetail.GetType Is GetType(DetailGoal) Then
                         CType(NewDetail, DetailGoal).lvPartners.LoadItems()
                     End If
-                Case UndoActionKey.Deleted
+                Case UndoActionKey.Removed
                     EmailList = CType(selRedoListItem.Parent, Emails)
                     EmailIndex = selRedoListItem.Index
                     ' Redo inserts the object held in NewValue, not the one found by Guid, at the
@@ -141,14 +141,14 @@ Partial Public Class frmLogFrame
         If selRedoListItem.PropertyName = "" Then
             ' this is a remove action 
             Select Case selRedoListItem.ActionIndex
-                Case UndoActionKey.Removed
+                Case UndoActionKey.Deleted
                     Dim ParentWebsiteList As Websites = CType(selRedoListItem.Parent, Websites)
                     If ParentWebsiteList Is Nothing Then Exit Function
                     ParentWebsiteList.Remove(selWebsite)
                     If NewDetail.GetType Is GetType(DetailGoal) Then
                         CType(NewDetail, DetailGoal).lvPartners.LoadItems()
                     End If
-                Case UndoActionKey.Deleted
+                Case UndoActionKey.Removed
                     Dim WebsiteList As Websites = CType(selRedoListItem.Parent, Websites)
                     Dim WebsiteIndex As Integer = selRedoListItem.Index
 
@@ -201,14 +201,14 @@ Partial Public Class frmLogFrame
         If selRedoListItem.PropertyName = "" Then
             ' this is a remove action 
             Select Case selRedoListItem.ActionIndex
-                Case UndoActionKey.Removed
+                Case UndoActionKey.Deleted
                     Dim ParentTargetGroupList As TargetGroups = CType(selRedoListItem.Parent, TargetGroups)
                     If ParentTargetGroupList Is Nothing Then Exit Function
                     ParentTargetGroupList.Remove(selTargetGroup)
                     If NewDetail.GetType Is GetType(DetailPurpose) Then
                         CType(NewDetail, DetailPurpose).ListViewTargetGroups.LoadItems()
                     End If
-                Case UndoActionKey.Deleted
+                Case UndoActionKey.Removed
                     Dim TargetGroupList As TargetGroups = CType(selRedoListItem.Parent, TargetGroups)
                     Dim TargetGroupIndex As Integer = selRedoListItem.Index
 
@@ -255,11 +255,11 @@ Partial Public Class frmLogFrame
         If selRedoListItem.PropertyName = "" Then
             ' this is a remove action 
             Select Case selRedoListItem.ActionIndex
-                Case UndoActionKey.Removed
+                Case UndoActionKey.Deleted
                     Dim ParentTargetGroupPropertyList As TargetGroupProperties = CType(selRedoListItem.Parent, TargetGroupProperties)
                     If ParentTargetGroupPropertyList Is Nothing Then Exit Function
                     ParentTargetGroupPropertyList.Remove(selTargetGroupProperty)
-                Case UndoActionKey.Deleted
+                Case UndoActionKey.Removed
                     Dim TargetGroupPropertyList As TargetGroupProperties = CType(selRedoListItem.Parent, TargetGroupProperties)
                     Dim TargetGroupPropertyIndex As Integer = selRedoListItem.Index
 
@@ -306,11 +306,11 @@ Partial Public Class frmLogFrame
         If selRedoListItem.PropertyName = "" Then
             ' this is a remove action 
             Select Case selRedoListItem.ActionIndex
-                Case UndoActionKey.Removed
+                Case UndoActionKey.Deleted
                     Dim ParentKeyMomentList As KeyMoments = CType(selRedoListItem.Parent, KeyMoments)
                     If ParentKeyMomentList Is Nothing Then Exit Function
                     ParentKeyMomentList.Remove(selKeyMoment)
-                Case UndoActionKey.Deleted
+                Case UndoActionKey.Removed
                     Dim KeyMomentList As KeyMoments = CType(selRedoListItem.Parent, KeyMoments)
                     Dim KeyMomentIndex As Integer = selRedoListItem.Index
 
@@ -364,11 +364,11 @@ Partial Public Class frmLogFrame
         If selRedoListItem.PropertyName = "" Then
             ' this is a remove action 
             Select Case selRedoListItem.ActionIndex
-                Case UndoActionKey.Removed
+                Case UndoActionKey.Deleted
                     Dim ParentBudgetItemList As BudgetItems = CType(selRedoListItem.Parent, BudgetItems)
                     If ParentBudgetItemList Is Nothing Then Exit Function
                     ParentBudgetItemList.Remove(selBudgetItem)
-                Case UndoActionKey.Deleted
+                Case UndoActionKey.Removed
                     Dim BudgetItemList As BudgetItems = CType(selRedoListItem.Parent, BudgetItems)
                     Dim BudgetItemIndex As Integer = selRedoListItem.Index
 

@@ -210,7 +210,7 @@ Public Class OfficeTests
             For Each ind As Indicator In selStruct.Indicators
                 lstLines.Add("  indicator: " & ind.Text)
                 For Each ver As VerificationSource In ind.VerificationSources
-                    lstLines.Add("    source: " & New RichTextPainter With {.Rtf = ver.RTF}.Text)
+                    lstLines.Add("    source: " & ver.Text)
                 Next
             Next
             For Each asm As Assumption In selStruct.Assumptions
