@@ -271,6 +271,8 @@ End Class
 
 Public Class SimpleNumericTextBox
     Inherits TextBox
+    ' Mono validates every child on close: only a box entered since its last validation records undo.
+    Private boolEntered As Boolean
 
     Private sngValue As Single
     Private boolSpaceOK As Boolean = True
@@ -438,6 +440,7 @@ Public Class SimpleNumericTextBox
 
     Protected Overrides Sub OnEnter(ByVal e As System.EventArgs)
         MyBase.OnEnter(e)
+        boolEntered = True
 
         'starting an undo action
         If DataBindings.Count > 0 Then
@@ -493,6 +496,8 @@ Public Class SimpleNumericTextBox
 
     Protected Overrides Sub OnValidated(ByVal e As System.EventArgs)
         MyBase.OnValidated(e)
+        If Not boolEntered Then Exit Sub
+        boolEntered = False
 
         ' NewValue must be stored before the comparison, and an entry is added only when the
         ' text differs from the value captured in OnEnter.
@@ -514,9 +519,12 @@ End Class
 
 Public Class TextBoxLF
     Inherits System.Windows.Forms.TextBox
+    ' Mono validates every child on close: only a box entered since its last validation records undo.
+    Private boolEntered As Boolean
 
     Protected Overrides Sub OnEnter(ByVal e As System.EventArgs)
         MyBase.OnEnter(e)
+        boolEntered = True
 
         'starting an undo action
         If DataBindings.Count > 0 Then
@@ -566,6 +574,8 @@ Public Class TextBoxLF
 
     Protected Overrides Sub OnValidated(ByVal e As System.EventArgs)
         MyBase.OnValidated(e)
+        If Not boolEntered Then Exit Sub
+        boolEntered = False
 
         frmLogFrame.UndoBuffer.NewValue = Text
 

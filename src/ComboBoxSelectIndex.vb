@@ -3,9 +3,12 @@
 ''' </summary>
 Public Class ComboBoxSelectIndex
     Inherits ComboBox
+    ' Mono validates every child on close: only a box entered since its last validation records undo.
+    Private entered As Boolean
 
     Protected Overrides Sub OnEnter(ByVal e As System.EventArgs)
         MyBase.OnEnter(e)
+        entered = True
 
         If Not Me.DataBindings.Count > 0 Then Exit Sub
 
@@ -63,6 +66,8 @@ Public Class ComboBoxSelectIndex
 
     Protected Overrides Sub OnValidated(ByVal e As System.EventArgs)
         MyBase.OnValidated(e)
+        If Not entered Then Exit Sub
+        entered = False
         With frmLogFrame
             .UndoBuffer.NewValue = Me.SelectedIndex
             ' Adds an entry on every validation, even when the index is unchanged.

@@ -4,9 +4,12 @@
 ''' </summary>
 Public Class ComboBoxSelectValue
     Inherits ComboBox
+    ' Mono validates every child on close: only a box entered since its last validation records undo.
+    Private entered As Boolean
 
     Protected Overrides Sub OnEnter(ByVal e As System.EventArgs)
         MyBase.OnEnter(e)
+        entered = True
 
         If Not Me.DataBindings.Count > 0 Then Exit Sub
 
@@ -62,6 +65,8 @@ Public Class ComboBoxSelectValue
 
     Protected Overrides Sub OnValidated(ByVal e As System.EventArgs)
         MyBase.OnValidated(e)
+        If Not entered Then Exit Sub
+        entered = False
         With frmLogFrame
             .UndoBuffer.NewValue = Me.SelectedValue
             ' Only logs an entry when the value differs from the one captured on entry; the

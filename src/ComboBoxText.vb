@@ -3,9 +3,12 @@
 ''' </summary>
 Public Class ComboBoxText
     Inherits ComboBox
+    ' Mono validates every child on close: only a box entered since its last validation records undo.
+    Private entered As Boolean
 
     Protected Overrides Sub OnEnter(ByVal e As System.EventArgs)
         MyBase.OnEnter(e)
+        entered = True
 
         If Not Me.DataBindings.Count > 0 Then Exit Sub
 
@@ -62,6 +65,8 @@ Public Class ComboBoxText
 
     Protected Overrides Sub OnValidated(ByVal e As System.EventArgs)
         MyBase.OnValidated(e)
+        If Not entered Then Exit Sub
+        entered = False
         With frmLogFrame
             .UndoBuffer.NewValue = Me.Text
             ' Compares the strings captured on entry and on validation; leaving the box unchanged

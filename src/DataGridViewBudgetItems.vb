@@ -122,9 +122,6 @@ Public Class DataGridViewBudgetItems
             .FillWeight = 100
             .AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
             .AutoComplete = True
-            ' This later assignment wins, so the column sizes to its displayed cells and not by
-            ' FillWeight.
-            .AutoSizeMode = DataGridViewAutoSizeColumnMode.DisplayedCells
             .Items.AddRange(frmLogFrame.LogFrame.NumberUnitsList.ToArray)
             .ValueType = GetType(System.String)
             .DataPropertyName = "NumberUnit"
@@ -134,6 +131,9 @@ Public Class DataGridViewBudgetItems
             .ValueMember = "Unit"
         End With
         Me.Columns.Add(dgvcbcUnit)
+        ' This later assignment wins, so the column sizes to its displayed cells and not by
+        ' FillWeight.
+        dgvcbcUnit.AutoSizeMode = DataGridViewAutoSizeColumnMode.DisplayedCells
 
         ' Duration field
         dgvTextColumn = New DataGridViewTextBoxColumn()

@@ -198,10 +198,10 @@ Public Class DataGridViewResponses
                 .HeaderText = "Range"
                 .MinimumWidth = 200
                 .FillWeight = 100
-                .AutoSizeMode = DataGridViewAutoSizeColumnMode.DisplayedCells
                 .DataPropertyName = "RangeField"
             End With
             Columns.Add(colRange)
+            colRange.AutoSizeMode = DataGridViewAutoSizeColumnMode.DisplayedCells
 
             'column target
             Dim colTarget As New DataGridViewTextBoxColumn()
@@ -210,10 +210,10 @@ Public Class DataGridViewResponses
                 .HeaderText = "Target"
                 .MinimumWidth = 200
                 .FillWeight = 100
-                .AutoSizeMode = DataGridViewAutoSizeColumnMode.DisplayedCells
                 .DataPropertyName = "TargetField"
             End With
             Columns.Add(colTarget)
+            colTarget.AutoSizeMode = DataGridViewAutoSizeColumnMode.DisplayedCells
         End If
 
         ' Columns(0) is Label1 only when ShowLabels is set; otherwise the first column added above

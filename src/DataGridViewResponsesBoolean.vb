@@ -111,10 +111,10 @@ Public Class DataGridViewResponsesBoolean
                     .HeaderText = "Target"
                     .MinimumWidth = 200
                     .FillWeight = 100
-                    .AutoSizeMode = DataGridViewAutoSizeColumnMode.DisplayedCells
                     .ReadOnly = True
                 End With
                 Me.Columns.Add(columnTarget)
+                columnTarget.AutoSizeMode = DataGridViewAutoSizeColumnMode.DisplayedCells
                 Me.Columns(0).AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
             End If
 

@@ -166,11 +166,11 @@ Public Class DataGridViewResponsesScales
                 .HeaderText = "Target"
                 .MinimumWidth = 200
                 .FillWeight = 100
-                .AutoSizeMode = DataGridViewAutoSizeColumnMode.DisplayedCells
                 ' Targets are set only through the range dialog opened by double-click.
                 .ReadOnly = True
             End With
             Columns.Add(objColRange)
+            objColRange.AutoSizeMode = DataGridViewAutoSizeColumnMode.DisplayedCells
         End If
         ' Column 0 is Label1 when labels are shown, otherwise the first class column.
         Columns(0).AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill

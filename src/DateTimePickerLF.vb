@@ -7,10 +7,13 @@ Imports BrareDex.LogFramer.frmLogFrame
 ''' </summary>
 Public Class DateTimePickerLF
     Inherits DateTimePicker
+    ' Mono validates every child on close: only a picker entered since its last validation records undo.
+    Private boolEntered As Boolean
 
     Protected Overrides Sub OnEnter(ByVal e As System.EventArgs)
 
         MyBase.OnEnter(e)
+        boolEntered = True
 
 
         ' Unbound pickers record nothing. The first binding's DataSource must be a BindingSource,
@@ -59,6 +62,8 @@ Public Class DateTimePickerLF
     Protected Overrides Sub OnValidated(ByVal e As System.EventArgs)
 
         MyBase.OnValidated(e)
+        If Not boolEntered Then Exit Sub
+        boolEntered = False
 
         With frmLogFrame
             'Add value to undo buffer

@@ -30,10 +30,11 @@ Partial Class DetailActivity
         Me.lblStartDate = New System.Windows.Forms.Label
         Me.ntbStartDate = New BrareDex.LogFramer.DateTimePickerLF
         Me.lblGuidReferenceMoment = New System.Windows.Forms.Label
+        Me.cmbGuidReferenceMoment = New BrareDex.LogFramer.ComboBoxSelectValue
+        Me.lblPeriod = New System.Windows.Forms.Label
         Me.ntbPeriod = New BrareDex.LogFramer.SimpleNumericTextBox
         Me.cmbPeriodUnit = New BrareDex.LogFramer.ComboBoxSelectIndex
         Me.cmbPeriodDirection = New BrareDex.LogFramer.ComboBoxSelectIndex
-        Me.cmbGuidReferenceMoment = New BrareDex.LogFramer.ComboBoxSelectValue
         Me.lblDuration = New System.Windows.Forms.Label
         Me.ntbDuration = New BrareDex.LogFramer.SimpleNumericTextBox
         Me.cmbDurationUnit = New BrareDex.LogFramer.ComboBoxSelectIndex
@@ -83,10 +84,11 @@ Partial Class DetailActivity
         Me.gbPlanning.Controls.Add(Me.lblStartDate)
         Me.gbPlanning.Controls.Add(Me.ntbStartDate)
         Me.gbPlanning.Controls.Add(Me.lblGuidReferenceMoment)
+        Me.gbPlanning.Controls.Add(Me.cmbGuidReferenceMoment)
+        Me.gbPlanning.Controls.Add(Me.lblPeriod)
         Me.gbPlanning.Controls.Add(Me.ntbPeriod)
         Me.gbPlanning.Controls.Add(Me.cmbPeriodUnit)
         Me.gbPlanning.Controls.Add(Me.cmbPeriodDirection)
-        Me.gbPlanning.Controls.Add(Me.cmbGuidReferenceMoment)
         Me.gbPlanning.Controls.Add(Me.lblDuration)
         Me.gbPlanning.Controls.Add(Me.ntbDuration)
         Me.gbPlanning.Controls.Add(Me.cmbDurationUnit)
@@ -153,7 +155,7 @@ Partial Class DetailActivity
         'lblStartDate
         '
         Me.lblStartDate.AutoSize = True
-        Me.lblStartDate.Location = New System.Drawing.Point(6, 23)
+        Me.lblStartDate.Location = New System.Drawing.Point(6, 21)
         Me.lblStartDate.Name = "lblStartDate"
         Me.lblStartDate.Size = New System.Drawing.Size(56, 13)
         Me.lblStartDate.TabIndex = 0
@@ -162,7 +164,7 @@ Partial Class DetailActivity
         'ntbStartDate
         '
         Me.ntbStartDate.Format = System.Windows.Forms.DateTimePickerFormat.Short
-        Me.ntbStartDate.Location = New System.Drawing.Point(109, 20)
+        Me.ntbStartDate.Location = New System.Drawing.Point(109, 18)
         Me.ntbStartDate.Name = "ntbStartDate"
         Me.ntbStartDate.Size = New System.Drawing.Size(120, 20)
         Me.ntbStartDate.TabIndex = 1
@@ -170,181 +172,190 @@ Partial Class DetailActivity
         'lblGuidReferenceMoment
         '
         Me.lblGuidReferenceMoment.AutoSize = True
-        Me.lblGuidReferenceMoment.Location = New System.Drawing.Point(6, 50)
+        Me.lblGuidReferenceMoment.Location = New System.Drawing.Point(6, 47)
         Me.lblGuidReferenceMoment.Name = "lblGuidReferenceMoment"
         Me.lblGuidReferenceMoment.Size = New System.Drawing.Size(86, 13)
         Me.lblGuidReferenceMoment.TabIndex = 2
         Me.lblGuidReferenceMoment.Text = "Or relative to:"
-        '
-        'ntbPeriod
-        '
-        Me.ntbPeriod.Location = New System.Drawing.Point(109, 47)
-        Me.ntbPeriod.Name = "ntbPeriod"
-        Me.ntbPeriod.Size = New System.Drawing.Size(40, 20)
-        Me.ntbPeriod.TabIndex = 3
-        '
-        'cmbPeriodUnit
-        '
-        Me.cmbPeriodUnit.FormattingEnabled = True
-        Me.cmbPeriodUnit.Location = New System.Drawing.Point(155, 47)
-        Me.cmbPeriodUnit.Name = "cmbPeriodUnit"
-        Me.cmbPeriodUnit.Size = New System.Drawing.Size(70, 21)
-        Me.cmbPeriodUnit.TabIndex = 4
-        '
-        'cmbPeriodDirection
-        '
-        Me.cmbPeriodDirection.FormattingEnabled = True
-        Me.cmbPeriodDirection.Location = New System.Drawing.Point(231, 47)
-        Me.cmbPeriodDirection.Name = "cmbPeriodDirection"
-        Me.cmbPeriodDirection.Size = New System.Drawing.Size(70, 21)
-        Me.cmbPeriodDirection.TabIndex = 5
         '
         'cmbGuidReferenceMoment
         '
         Me.cmbGuidReferenceMoment.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.cmbGuidReferenceMoment.FormattingEnabled = True
-        Me.cmbGuidReferenceMoment.Location = New System.Drawing.Point(307, 47)
+        Me.cmbGuidReferenceMoment.Location = New System.Drawing.Point(109, 44)
         Me.cmbGuidReferenceMoment.Name = "cmbGuidReferenceMoment"
-        Me.cmbGuidReferenceMoment.Size = New System.Drawing.Size(103, 21)
-        Me.cmbGuidReferenceMoment.TabIndex = 6
+        Me.cmbGuidReferenceMoment.Size = New System.Drawing.Size(301, 21)
+        Me.cmbGuidReferenceMoment.TabIndex = 3
+        '
+        'lblPeriod
+        '
+        Me.lblPeriod.AutoSize = True
+        Me.lblPeriod.Location = New System.Drawing.Point(6, 73)
+        Me.lblPeriod.Name = "lblPeriod"
+        Me.lblPeriod.Size = New System.Drawing.Size(40, 13)
+        Me.lblPeriod.TabIndex = 4
+        Me.lblPeriod.Text = "Period:"
+        '
+        'ntbPeriod
+        '
+        Me.ntbPeriod.Location = New System.Drawing.Point(109, 70)
+        Me.ntbPeriod.Name = "ntbPeriod"
+        Me.ntbPeriod.Size = New System.Drawing.Size(40, 20)
+        Me.ntbPeriod.TabIndex = 5
+        '
+        'cmbPeriodUnit
+        '
+        Me.cmbPeriodUnit.FormattingEnabled = True
+        Me.cmbPeriodUnit.Location = New System.Drawing.Point(155, 70)
+        Me.cmbPeriodUnit.Name = "cmbPeriodUnit"
+        Me.cmbPeriodUnit.Size = New System.Drawing.Size(70, 21)
+        Me.cmbPeriodUnit.TabIndex = 6
+        '
+        'cmbPeriodDirection
+        '
+        Me.cmbPeriodDirection.FormattingEnabled = True
+        Me.cmbPeriodDirection.Location = New System.Drawing.Point(231, 70)
+        Me.cmbPeriodDirection.Name = "cmbPeriodDirection"
+        Me.cmbPeriodDirection.Size = New System.Drawing.Size(70, 21)
+        Me.cmbPeriodDirection.TabIndex = 7
         '
         'lblDuration
         '
         Me.lblDuration.AutoSize = True
-        Me.lblDuration.Location = New System.Drawing.Point(6, 77)
+        Me.lblDuration.Location = New System.Drawing.Point(6, 99)
         Me.lblDuration.Name = "lblDuration"
         Me.lblDuration.Size = New System.Drawing.Size(50, 13)
-        Me.lblDuration.TabIndex = 7
+        Me.lblDuration.TabIndex = 8
         Me.lblDuration.Text = "Duration:"
         '
         'ntbDuration
         '
-        Me.ntbDuration.Location = New System.Drawing.Point(109, 74)
+        Me.ntbDuration.Location = New System.Drawing.Point(109, 96)
         Me.ntbDuration.Name = "ntbDuration"
         Me.ntbDuration.Size = New System.Drawing.Size(40, 20)
-        Me.ntbDuration.TabIndex = 8
+        Me.ntbDuration.TabIndex = 9
         '
         'cmbDurationUnit
         '
         Me.cmbDurationUnit.FormattingEnabled = True
-        Me.cmbDurationUnit.Location = New System.Drawing.Point(155, 74)
+        Me.cmbDurationUnit.Location = New System.Drawing.Point(155, 96)
         Me.cmbDurationUnit.Name = "cmbDurationUnit"
         Me.cmbDurationUnit.Size = New System.Drawing.Size(70, 21)
-        Me.cmbDurationUnit.TabIndex = 9
+        Me.cmbDurationUnit.TabIndex = 10
         '
         'lblPreparation
         '
         Me.lblPreparation.AutoSize = True
-        Me.lblPreparation.Location = New System.Drawing.Point(6, 104)
+        Me.lblPreparation.Location = New System.Drawing.Point(6, 125)
         Me.lblPreparation.Name = "lblPreparation"
         Me.lblPreparation.Size = New System.Drawing.Size(68, 13)
-        Me.lblPreparation.TabIndex = 10
+        Me.lblPreparation.TabIndex = 11
         Me.lblPreparation.Text = "Preparation:"
         '
         'ntbPreparation
         '
-        Me.ntbPreparation.Location = New System.Drawing.Point(109, 101)
+        Me.ntbPreparation.Location = New System.Drawing.Point(109, 122)
         Me.ntbPreparation.Name = "ntbPreparation"
         Me.ntbPreparation.Size = New System.Drawing.Size(40, 20)
-        Me.ntbPreparation.TabIndex = 11
+        Me.ntbPreparation.TabIndex = 12
         '
         'cmbPreparationUnit
         '
         Me.cmbPreparationUnit.FormattingEnabled = True
-        Me.cmbPreparationUnit.Location = New System.Drawing.Point(155, 101)
+        Me.cmbPreparationUnit.Location = New System.Drawing.Point(155, 122)
         Me.cmbPreparationUnit.Name = "cmbPreparationUnit"
         Me.cmbPreparationUnit.Size = New System.Drawing.Size(70, 21)
-        Me.cmbPreparationUnit.TabIndex = 12
+        Me.cmbPreparationUnit.TabIndex = 13
         '
         'chkPreparationRepeat
         '
         Me.chkPreparationRepeat.AutoSize = True
-        Me.chkPreparationRepeat.Location = New System.Drawing.Point(231, 103)
+        Me.chkPreparationRepeat.Location = New System.Drawing.Point(231, 124)
         Me.chkPreparationRepeat.Name = "chkPreparationRepeat"
         Me.chkPreparationRepeat.Size = New System.Drawing.Size(150, 17)
-        Me.chkPreparationRepeat.TabIndex = 13
+        Me.chkPreparationRepeat.TabIndex = 14
         Me.chkPreparationRepeat.Text = "Repeat with the activity"
         Me.chkPreparationRepeat.UseVisualStyleBackColor = True
         '
         'lblFollowUp
         '
         Me.lblFollowUp.AutoSize = True
-        Me.lblFollowUp.Location = New System.Drawing.Point(6, 131)
+        Me.lblFollowUp.Location = New System.Drawing.Point(6, 151)
         Me.lblFollowUp.Name = "lblFollowUp"
         Me.lblFollowUp.Size = New System.Drawing.Size(56, 13)
-        Me.lblFollowUp.TabIndex = 14
+        Me.lblFollowUp.TabIndex = 15
         Me.lblFollowUp.Text = "Follow-up:"
         '
         'ntbFollowUp
         '
-        Me.ntbFollowUp.Location = New System.Drawing.Point(109, 128)
+        Me.ntbFollowUp.Location = New System.Drawing.Point(109, 148)
         Me.ntbFollowUp.Name = "ntbFollowUp"
         Me.ntbFollowUp.Size = New System.Drawing.Size(40, 20)
-        Me.ntbFollowUp.TabIndex = 15
+        Me.ntbFollowUp.TabIndex = 16
         '
         'cmbFollowUpUnit
         '
         Me.cmbFollowUpUnit.FormattingEnabled = True
-        Me.cmbFollowUpUnit.Location = New System.Drawing.Point(155, 128)
+        Me.cmbFollowUpUnit.Location = New System.Drawing.Point(155, 148)
         Me.cmbFollowUpUnit.Name = "cmbFollowUpUnit"
         Me.cmbFollowUpUnit.Size = New System.Drawing.Size(70, 21)
-        Me.cmbFollowUpUnit.TabIndex = 16
+        Me.cmbFollowUpUnit.TabIndex = 17
         '
         'chkFollowUpRepeat
         '
         Me.chkFollowUpRepeat.AutoSize = True
-        Me.chkFollowUpRepeat.Location = New System.Drawing.Point(231, 130)
+        Me.chkFollowUpRepeat.Location = New System.Drawing.Point(231, 150)
         Me.chkFollowUpRepeat.Name = "chkFollowUpRepeat"
         Me.chkFollowUpRepeat.Size = New System.Drawing.Size(150, 17)
-        Me.chkFollowUpRepeat.TabIndex = 17
+        Me.chkFollowUpRepeat.TabIndex = 18
         Me.chkFollowUpRepeat.Text = "Repeat with the activity"
         Me.chkFollowUpRepeat.UseVisualStyleBackColor = True
         '
         'lblRepeat
         '
         Me.lblRepeat.AutoSize = True
-        Me.lblRepeat.Location = New System.Drawing.Point(6, 158)
+        Me.lblRepeat.Location = New System.Drawing.Point(6, 177)
         Me.lblRepeat.Name = "lblRepeat"
         Me.lblRepeat.Size = New System.Drawing.Size(72, 13)
-        Me.lblRepeat.TabIndex = 18
+        Me.lblRepeat.TabIndex = 19
         Me.lblRepeat.Text = "Repeat every:"
         '
         'ntbRepeat
         '
-        Me.ntbRepeat.Location = New System.Drawing.Point(109, 155)
+        Me.ntbRepeat.Location = New System.Drawing.Point(109, 174)
         Me.ntbRepeat.Name = "ntbRepeat"
         Me.ntbRepeat.Size = New System.Drawing.Size(40, 20)
-        Me.ntbRepeat.TabIndex = 19
+        Me.ntbRepeat.TabIndex = 20
         '
         'cmbRepeatUnit
         '
         Me.cmbRepeatUnit.FormattingEnabled = True
-        Me.cmbRepeatUnit.Location = New System.Drawing.Point(155, 155)
+        Me.cmbRepeatUnit.Location = New System.Drawing.Point(155, 174)
         Me.cmbRepeatUnit.Name = "cmbRepeatUnit"
         Me.cmbRepeatUnit.Size = New System.Drawing.Size(70, 21)
-        Me.cmbRepeatUnit.TabIndex = 20
+        Me.cmbRepeatUnit.TabIndex = 21
         '
         'lblRepeatTimes
         '
         Me.lblRepeatTimes.AutoSize = True
-        Me.lblRepeatTimes.Location = New System.Drawing.Point(231, 158)
+        Me.lblRepeatTimes.Location = New System.Drawing.Point(231, 177)
         Me.lblRepeatTimes.Name = "lblRepeatTimes"
         Me.lblRepeatTimes.Size = New System.Drawing.Size(34, 13)
-        Me.lblRepeatTimes.TabIndex = 21
+        Me.lblRepeatTimes.TabIndex = 22
         Me.lblRepeatTimes.Text = "times:"
         '
         'ntbRepeatTimes
         '
-        Me.ntbRepeatTimes.Location = New System.Drawing.Point(271, 155)
+        Me.ntbRepeatTimes.Location = New System.Drawing.Point(271, 174)
         Me.ntbRepeatTimes.Name = "ntbRepeatTimes"
         Me.ntbRepeatTimes.Size = New System.Drawing.Size(40, 20)
-        Me.ntbRepeatTimes.TabIndex = 22
+        Me.ntbRepeatTimes.TabIndex = 23
         '
         'lblOrganisation
         '
         Me.lblOrganisation.AutoSize = True
-        Me.lblOrganisation.Location = New System.Drawing.Point(6, 23)
+        Me.lblOrganisation.Location = New System.Drawing.Point(6, 21)
         Me.lblOrganisation.Name = "lblOrganisation"
         Me.lblOrganisation.Size = New System.Drawing.Size(69, 13)
         Me.lblOrganisation.TabIndex = 0
@@ -355,7 +366,7 @@ Partial Class DetailActivity
         Me.cmbOrganisation.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.cmbOrganisation.FormattingEnabled = True
-        Me.cmbOrganisation.Location = New System.Drawing.Point(109, 20)
+        Me.cmbOrganisation.Location = New System.Drawing.Point(109, 18)
         Me.cmbOrganisation.Name = "cmbOrganisation"
         Me.cmbOrganisation.Size = New System.Drawing.Size(301, 21)
         Me.cmbOrganisation.TabIndex = 1
@@ -363,7 +374,7 @@ Partial Class DetailActivity
         'lblLocation
         '
         Me.lblLocation.AutoSize = True
-        Me.lblLocation.Location = New System.Drawing.Point(6, 50)
+        Me.lblLocation.Location = New System.Drawing.Point(6, 47)
         Me.lblLocation.Name = "lblLocation"
         Me.lblLocation.Size = New System.Drawing.Size(51, 13)
         Me.lblLocation.TabIndex = 2
@@ -374,7 +385,7 @@ Partial Class DetailActivity
         Me.cmbLocation.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.cmbLocation.FormattingEnabled = True
-        Me.cmbLocation.Location = New System.Drawing.Point(109, 47)
+        Me.cmbLocation.Location = New System.Drawing.Point(109, 44)
         Me.cmbLocation.Name = "cmbLocation"
         Me.cmbLocation.Size = New System.Drawing.Size(301, 21)
         Me.cmbLocation.TabIndex = 3
@@ -382,7 +393,7 @@ Partial Class DetailActivity
         'lblType
         '
         Me.lblType.AutoSize = True
-        Me.lblType.Location = New System.Drawing.Point(6, 77)
+        Me.lblType.Location = New System.Drawing.Point(6, 73)
         Me.lblType.Name = "lblType"
         Me.lblType.Size = New System.Drawing.Size(34, 13)
         Me.lblType.TabIndex = 4
@@ -390,7 +401,7 @@ Partial Class DetailActivity
         '
         'ntbType
         '
-        Me.ntbType.Location = New System.Drawing.Point(109, 74)
+        Me.ntbType.Location = New System.Drawing.Point(109, 70)
         Me.ntbType.Name = "ntbType"
         Me.ntbType.Size = New System.Drawing.Size(40, 20)
         Me.ntbType.TabIndex = 5
@@ -422,10 +433,11 @@ Partial Class DetailActivity
     Friend WithEvents lblStartDate As System.Windows.Forms.Label
     Friend WithEvents ntbStartDate As BrareDex.LogFramer.DateTimePickerLF
     Friend WithEvents lblGuidReferenceMoment As System.Windows.Forms.Label
+    Friend WithEvents cmbGuidReferenceMoment As BrareDex.LogFramer.ComboBoxSelectValue
+    Friend WithEvents lblPeriod As System.Windows.Forms.Label
     Friend WithEvents ntbPeriod As BrareDex.LogFramer.SimpleNumericTextBox
     Friend WithEvents cmbPeriodUnit As BrareDex.LogFramer.ComboBoxSelectIndex
     Friend WithEvents cmbPeriodDirection As BrareDex.LogFramer.ComboBoxSelectIndex
-    Friend WithEvents cmbGuidReferenceMoment As BrareDex.LogFramer.ComboBoxSelectValue
     Friend WithEvents lblDuration As System.Windows.Forms.Label
     Friend WithEvents ntbDuration As BrareDex.LogFramer.SimpleNumericTextBox
     Friend WithEvents cmbDurationUnit As BrareDex.LogFramer.ComboBoxSelectIndex

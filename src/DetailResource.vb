@@ -38,9 +38,14 @@ Public Class DetailResource
             tbResource.Text = CurrentResource.Text
 
             ' The grid edits the resource's own budget items. They must be assigned before
-            ' LoadColumns, which loads the rows.
+            ' LoadColumns, which loads the rows. Mono cannot add a column that sizes to its cells
+            ' while the entry row for a new item is shown, so that row is switched on, and the
+            ' rows loaded again, once the columns are there.
             dgvBudgetItems.BudgetItems = CurrentResource.BudgetItems
+            dgvBudgetItems.AllowUserToAddRows = False
             dgvBudgetItems.LoadColumns()
+            dgvBudgetItems.AllowUserToAddRows = True
+            dgvBudgetItems.LoadItems()
         End If
 
     End Sub

@@ -163,6 +163,7 @@ Public Class DialogKeyMoment
     Private Sub dtpKeyMoment_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpKeyMoment.Validated
 
         Dim StartDate As Date
+        If boolHasFocus = False Then Exit Sub 'a picker that was never entered has no date of its own in the undo buffer
 
         If boolHasFocus = True Then
 

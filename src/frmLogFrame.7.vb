@@ -36,7 +36,7 @@ Partial Public Class frmLogFrame
                         AddVSources.Remove(newVerificationSource)
                     End If
                 Case Else
-                    If newVerificationSource IsNot Nothing Then newVerificationSource.RTF = CStr(selRedoListItem.OldValue)
+                    If newVerificationSource IsNot Nothing Then newVerificationSource.RTF = CStr(selRedoListItem.NewValue)
             End Select
 
             Return True
@@ -113,7 +113,7 @@ Partial Public Class frmLogFrame
                     AddResources.Remove(newResource)
                 End If
             Case Else
-                If newResource IsNot Nothing Then newResource.RTF = CStr(selRedoListItem.OldValue)
+                If newResource IsNot Nothing Then newResource.RTF = CStr(selRedoListItem.NewValue)
         End Select
 
         Return True
@@ -164,7 +164,7 @@ Partial Public Class frmLogFrame
                     newResource.BudgetValue = CType(selRedoListItem.NewValue, Single)
                 End If
             Case Else
-                If newResource IsNot Nothing Then newResource.Budget = CStr(selRedoListItem.OldValue)
+                If newResource IsNot Nothing Then newResource.Budget = CStr(selRedoListItem.NewValue)
         End Select
     End Function
 
@@ -239,7 +239,7 @@ Partial Public Class frmLogFrame
                         AddAssumption.Remove(newAssumption)
                     End If
                 Case Else
-                    If newAssumption IsNot Nothing Then newAssumption.RTF = CStr(selRedoListItem.OldValue)
+                    If newAssumption IsNot Nothing Then newAssumption.RTF = CStr(selRedoListItem.NewValue)
             End Select
             Return True
         Else

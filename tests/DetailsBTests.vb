@@ -8,6 +8,14 @@ Imports BrareDex.LogFramer
 ''' dialogs that the purpose and indicator panes open.
 ''' </summary>
 Public Class DetailsBTests
+    Implements IDisposable
+
+    ''' <summary>
+    ''' Other tests expect the default layout, without means and budget.
+    ''' </summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        BrareDex.LogFramer.My.MySettings.Default.setShowMeansBudget = False
+    End Sub
 
     Private Shared Function MainForm() As frmLogFrame
         Dim frm As frmLogFrame = BrareDex.LogFramer.My.MyProject.Forms.frmLogFrame

@@ -108,28 +108,40 @@ Public Class PrintTests
         Dim pagesPrinted() As PreviewPageInfo = Nothing
         Dim tmrUser As New Timer
         tmrUser.Interval = 100
+        Dim exFailed As Exception = Nothing
         AddHandler tmrUser.Tick, Sub()
-                                     For Each frmOpen As Form In Application.OpenForms
-                                         If TypeOf frmOpen Is PrintPreviewDialog Then
-                                             tmrUser.Stop()
-                                             doc = CType(frmOpen, PrintPreviewDialog).Document
-                                             Dim ctlPreview As New PreviewPrintController
-                                             doc.PrintController = ctlPreview
-                                             doc.Print()
-                                             pagesPrinted = ctlPreview.GetPreviewPageInfo()
-                                             frmOpen.Close()
-                                             Exit For
-                                         ElseIf frmOpen.Modal And frmOpen.AcceptButton IsNot Nothing And frmOpen.Tag Is Nothing Then
-                                             frmOpen.Tag = "answered"
-                                             If choose IsNot Nothing Then choose(frmOpen)
-                                             CType(frmOpen.AcceptButton, Button).PerformClick()
-                                             Exit For
-                                         End If
-                                     Next
+                                     Try
+                                         For Each frmOpen As Form In Application.OpenForms
+                                             If TypeOf frmOpen Is PrintPreviewDialog Then
+                                                 tmrUser.Stop()
+                                                 doc = CType(frmOpen, PrintPreviewDialog).Document
+                                                 Dim ctlPreview As New PreviewPrintController
+                                                 doc.PrintController = ctlPreview
+                                                 doc.Print()
+                                                 pagesPrinted = ctlPreview.GetPreviewPageInfo()
+                                                 frmOpen.Close()
+                                                 Exit For
+                                             ElseIf frmOpen.Modal And frmOpen.AcceptButton IsNot Nothing And frmOpen.Tag Is Nothing Then
+                                                 frmOpen.Tag = "answered"
+                                                 If choose IsNot Nothing Then choose(frmOpen)
+                                                 CType(frmOpen.AcceptButton, Button).PerformClick()
+                                                 Exit For
+                                             End If
+                                         Next
+                                     Catch ex As Exception
+                                         ' A failing job closes every window it opened, so the test fails instead of waiting.
+                                         tmrUser.Stop()
+                                         exFailed = ex
+                                         For i As Integer = Application.OpenForms.Count - 1 To 0 Step -1
+                                             If Not TypeOf Application.OpenForms(i) Is frmLogFrame Then Application.OpenForms(i).Close()
+                                         Next
+                                     End Try
                                  End Sub
         tmrUser.Start()
         mnuItem.PerformClick()
         tmrUser.Dispose()
+
+        If exFailed IsNot Nothing Then Throw New InvalidOperationException("The print job failed.", exFailed)
 
         pages = pagesPrinted
         Assert.NotNull(doc)
