@@ -441,12 +441,17 @@ Public Class PrintPlanning
                 sngScale = CSng(PlanningWidth / intDays)
         End Select
 
-        TotalPlanningWidth = CInt(intDays * sngScale)
+        ' Truncated, so a period scaled to the planning width never spills onto a second page.
+        TotalPlanningWidth = CInt(Fix(intDays * sngScale))
         intHorPages = Math.Max(1, CInt(Math.Ceiling(TotalPlanningWidth / PlanningWidth)))
         intCurrentHorPage = 1
         intStartIndex = 0
     End Sub
 
+    ''' <summary>
+    ''' Draws the headers and the rows from intStartIndex that fit, each with its sort number, its
+    ''' text and its part of the chart on this page's window of the period.
+    ''' </summary>
     Protected Overrides Sub OnPrintPage(ByVal e As System.Drawing.Printing.PrintPageEventArgs)
         MyBase.OnPrintPage(e)
 

@@ -3,7 +3,9 @@ Public Class RTFcellLogFrame
 
 
     Public Overloads Overrides Sub InitializeEditingControl(ByVal rowIndex As Integer, ByVal initialFormattedValue As Object, ByVal dataGridViewCellStyle As DataGridViewCellStyle)
-        MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
+        ' Mono's text-box cell would put its own text box in place of the EditType editor here;
+        ' its grid has already set up that editor, so Mono skips the base call.
+        If Type.GetType("Mono.Runtime") Is Nothing Then MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
 
         ' The cast relies on EditType returning RTFeditingControlLogFrame.
         Dim ctl As RTFeditingControlLogFrame = CType(Me.DataGridView.EditingControl, RTFeditingControlLogFrame)

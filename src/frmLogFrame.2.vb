@@ -466,7 +466,7 @@ Partial Public Class frmLogFrame
             strProjectTitle = "New frame"
         End If
 
-        Me.Text = "LogFramer -{ " & strProjectTitle
+        Me.Text = "LogFramer - " & strProjectTitle
         buttonHideNew_Set()
     End Sub
 

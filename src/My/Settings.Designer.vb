@@ -118,7 +118,7 @@ Namespace My
 
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.DefaultSettingValueAttribute("Logframer_1_0_Help.chm")>  _
+         Global.System.Configuration.DefaultSettingValueAttribute("Logframer 1.0 Help.chm")>  _
         Public Property setHelpPath() As String
             Get
                 Return CType(Me("setHelpPath"),String)
