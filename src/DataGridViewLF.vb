@@ -1534,9 +1534,9 @@ Partial Public Class DataGridViewLF
             ' The outline is recomputed from SelectedCells on every row paint.
             SelectionRectangle()
 
-            Dim formGraph As Graphics = Me.CreateGraphics
-            ' The outline is drawn on a Graphics from CreateGraphics, which covers the whole
-            ' control, rather than on the row's e.Graphics.
+            Dim formGraph As Graphics = e.Graphics
+            ' The row's e.Graphics covers the whole control, so the outline is drawn whole, over
+            ' the rows painted before.
             ControlPaint.DrawBorder(formGraph, rCurrentSel, Color.Red, ButtonBorderStyle.Solid)
 
         End If
@@ -1546,7 +1546,7 @@ Partial Public Class DataGridViewLF
     ''' Paints a section title row (RowType 1) as one band. Each visible Nr/text pair becomes one
     ''' box holding, in order, the struct, the indicator or resource, the verification or budget,
     ''' and the assumption text. Everything is drawn into an off-screen bitmap and then copied
-    ''' through a BufferedGraphics.
+    ''' onto the row's Graphics.
     ''' </summary>
     Private Sub RowPostPaint_PaintSections(ByVal e As System.Windows.Forms.DataGridViewRowPostPaintEventArgs, ByVal selGridRow As GridRow)
 
@@ -1575,15 +1575,13 @@ Partial Public Class DataGridViewLF
         Dim rPaint0, rPaint1, rPaint2, rPaint4 As Rectangle
         Dim pDraw0 As Point
         Dim pDraw1, pDraw2, pDraw3 As Point
-        Dim buf As BufferedGraphics
         Dim dGraph As Graphics
 
         ' The width covers all visible columns, less the horizontal scroll offset, plus 1.
-        Dim rAll As New Rectangle(rowHeadersWidth + 1, e.RowBounds.Top, Me.Columns.GetColumnsWidth(DataGridViewElementStates.Visible) - Me.HorizontalScrollingOffset + 1, e.RowBounds.Height)
+        Dim rAll As New Rectangle(rowHeadersWidth + 1, e.RowBounds.Top, VisibleColumnsWidth() - Me.HorizontalScrollingOffset + 1, e.RowBounds.Height)
         Dim rArray As New Rectangle(rAll.X, rAll.Y, rAll.Width + rowHeadersWidth, rAll.Height)
 
-        buf = bufContext.Allocate(Me.CreateGraphics, rAll)
-        dGraph = buf.Graphics
+        dGraph = e.Graphics
 
         ' Bitmap coordinates start at 0, so pDraw0 stays at (0, 0).
         Dim MemImage As New Bitmap(rArray.Width, rArray.Height)
@@ -1681,10 +1679,6 @@ Partial Public Class DataGridViewLF
         ' Drawn last so the thin top line lies over the text boxes.
         memGraphics.DrawLine(penBlack1, Memr.Left, Memr.Top, Memr.Right, Memr.Top)
         dGraph.DrawImage(MemImage, rArray)
-        ' Render copies the buffer onto the Graphics it was allocated on; the buffer is disposed
-        ' right after.
-        buf.Render()
-        buf.Dispose()
 
     End Sub
 
@@ -1712,7 +1706,7 @@ Partial Public Class DataGridViewLF
 
         Dim intTop As Integer = e.RowBounds.Top
 
-        Dim rAll As New Rectangle(rowHeadersWidth, intTop, Me.Columns.GetColumnsWidth(DataGridViewElementStates.Visible) - Me.HorizontalScrollingOffset + 1, e.RowBounds.Height)
+        Dim rAll As New Rectangle(rowHeadersWidth, intTop, VisibleColumnsWidth() - Me.HorizontalScrollingOffset + 1, e.RowBounds.Height)
         Dim rRTF, rSort As Rectangle
         Dim SortFont As Font
         Dim stringFormat As New StringFormat()
@@ -1744,15 +1738,25 @@ Partial Public Class DataGridViewLF
 
         ' The text width is all visible columns, less the Nr column and the horizontal scroll
         ' offset, plus 1.
-        Dim rPaint As New Rectangle(rRTF.X, rRTF.Y, Me.Columns.GetColumnsWidth(DataGridViewElementStates.Visible) - rSort.Width - Me.HorizontalScrollingOffset + 1, e.RowBounds.Height)
+        Dim rPaint As New Rectangle(rRTF.X, rRTF.Y, VisibleColumnsWidth() - rSort.Width - Me.HorizontalScrollingOffset + 1, e.RowBounds.Height)
 
 
         RichTextPainter.Rtf = selGridRow.StructRTF
-        RichTextPainter.RtfDraw(rPaint, Me.CreateGraphics, boolVerSource, False, False, False)
+        RichTextPainter.RtfDraw(rPaint, e.Graphics, boolVerSource, False, False, False)
 
         e.Graphics.DrawLine(penBlack1, rAll.Left, rAll.Top, rAll.Right, rAll.Top)
 
     End Sub
+
+    ''' <summary>
+    ''' The width of all visible columns, as Columns.GetColumnsWidth gives it on the .NET Framework;
+    ''' under Mono that method always returns 0.
+    ''' </summary>
+    Private Function VisibleColumnsWidth() As Integer
+        For Each col As DataGridViewColumn In Columns
+            If col.Visible Then VisibleColumnsWidth += col.Width
+        Next
+    End Function
 #End Region
 
 #Region "Height calc"

@@ -264,6 +264,9 @@ Class RTFeditingControlLogFrame
     ''' </summary>
     Protected Overrides Sub OnSelectionChanged(ByVal e As System.EventArgs)
         MyBase.OnSelectionChanged(e)
+        ' Mono changes the selection while the grid is still setting the editor up, before it
+        ' hands the editor its grid.
+        If EditingControlDataGridView Is Nothing Then Exit Sub
         EditTextStart = MyBase.SelectionStart
         EditTextLength = MyBase.SelectionLength
     End Sub
