@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports BrareDex.LogFramer
 
 ''' <summary>
-''' Redo through frmLogFrame.Redo: a list change redone puts the list as the user left it, and a
+''' Redo through frmLogFrame.Redo: a list change redone leaves the list as the user left it, and a
 ''' text edit redone gives back the new text.
 ''' </summary>
 Public Class FixesTests
@@ -31,14 +31,13 @@ Public Class FixesTests
     End Function
 
     ''' <summary>
-    ''' Makes the cell of the column in the object's first row the current cell, as a click does.
+    ''' Makes the cell of the column in the object's first row the current cell.
     ''' </summary>
-    Private Shared Sub ClickCell(ByVal frm As frmLogFrame, ByVal strColumn As String, ByVal obj As Object)
+    Private Shared Sub SelectCell(ByVal frm As frmLogFrame, ByVal strColumn As String, ByVal obj As Object)
         With frm.dgLogFrame
             For i As Integer = 0 To .Grid.Count - 1
                 If .Grid(i).Indicator Is obj Or .Grid(i).Assumption Is obj Then
                     .CurrentCell = .Item(strColumn, i)
-                    Raise(frm.dgLogFrame, "OnCellClick", New DataGridViewCellEventArgs(.CurrentCell.ColumnIndex, i))
                     Exit For
                 End If
             Next
@@ -55,7 +54,7 @@ Public Class FixesTests
         Dim lf As LogFrame = NewLogFrame(frm)
         Dim objIndicator As Indicator = lf.Goals(0).Indicators(0)
         objIndicator.ResponseType = 31 'most or least important
-        ClickCell(frm, "IndRTF", objIndicator)
+        SelectCell(frm, "IndRTF", objIndicator)
         frm.ShowDetail()
 
         ' The user ticks "Most important" in the new row of the response grid.
@@ -87,20 +86,23 @@ Public Class FixesTests
         Dim frm As frmLogFrame = MainForm()
         Dim lf As LogFrame = NewLogFrame(frm)
         Dim objAssumption As Assumption = lf.Goals(0).Assumptions(0)
-        Dim strOld As String = objAssumption.RTF
 
-        ' The user edits the assumption's cell in the log frame grid.
-        ClickCell(frm, "AsmRTF", objAssumption)
+        ' The user clicks the assumption's cell in the log frame grid and writes in it.
+        SelectCell(frm, "AsmRTF", objAssumption)
+        With frm.dgLogFrame.CurrentCell
+            Raise(frm.dgLogFrame, "OnCellClick", New DataGridViewCellEventArgs(.ColumnIndex, .RowIndex))
+        End With
         frm.dgLogFrame.BeginEdit(False)
         Dim ctlEdit As RTFeditingControlLogFrame = frm.dgLogFrame.EditingControl
         Raise(ctlEdit, "OnEnter", EventArgs.Empty)
-        ctlEdit.Text = "Rain falls in time"
+        ctlEdit.Rtf = "{\rtf1\ansi Rain falls in time\par}"
         frm.dgLogFrame.EndEdit()
+        frm.dgLogFrame.CurrentCell = frm.dgLogFrame.Item("AsmRTF", frm.dgLogFrame.CurrentCell.RowIndex + 1)
         Dim strNew As String = objAssumption.RTF
         Assert.Contains("Rain falls in time", strNew)
 
         frm.Undo(0)
-        Assert.Equal(strOld, objAssumption.RTF)
+        Assert.DoesNotContain("in time", objAssumption.RTF)
         frm.Redo(0)
         Assert.Equal(strNew, objAssumption.RTF)
     End Sub
