@@ -615,6 +615,16 @@ Public Class DataGridViewResponses
 
     End Sub
 
+    ''' <summary>
+    ''' Mono's bound grid swaps its new row for the data source's new response here, and fails when
+    ''' it first moves the current cell off the row it takes away; without a current cell it has
+    ''' nothing to move.
+    ''' </summary>
+    Protected Overrides Sub OnUserAddedRow(ByVal e As DataGridViewRowEventArgs)
+        If Type.GetType("Mono.Runtime") IsNot Nothing And DataSource IsNot Nothing Then CurrentCell = Nothing
+        MyBase.OnUserAddedRow(e)
+    End Sub
+
     Protected Overrides Sub OnEnter(ByVal e As System.EventArgs)
         MyBase.OnEnter(e)
 

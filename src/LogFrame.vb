@@ -115,8 +115,9 @@ Imports System.Xml.Serialization
 
     ''' <summary>
     ''' Reads the first ProjectBeginning key moment. Returns Date.MinValue when there is none.
+    ''' Not written to the file, where the key moments already carry both dates.
     ''' </summary>
-    Public Property StartDate() As Date
+    <XmlIgnore()> Public Property StartDate() As Date
         Get
             For Each k As KeyMoment In Me.KeyMoments
                 If k.Type = KeyMoment.KeyMomentType.ProjectBeginning Then
@@ -141,7 +142,7 @@ Imports System.Xml.Serialization
         End Set
     End Property
 
-    Public Property EndDate() As Date
+    <XmlIgnore()> Public Property EndDate() As Date
         Get
             For Each k As KeyMoment In Me.KeyMoments
                 If k.Type = KeyMoment.KeyMomentType.ProjectEnd Then

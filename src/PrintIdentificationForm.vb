@@ -167,6 +167,7 @@ Public Class PrintIdentificationForm
 
     Protected Overrides Sub OnQueryPageSettings(ByVal e As System.Drawing.Printing.QueryPageSettingsEventArgs)
         MyBase.OnQueryPageSettings(e)
+        PrintLogFrame.TurnLandscapePreviewPage(Me, e)
     End Sub
 
     Protected Overrides Sub OnEndPrint(ByVal e As PrintEventArgs)

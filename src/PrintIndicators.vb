@@ -194,6 +194,11 @@ Public Class PrintIndicators
         Return Me.LogFrame.StructName(selStruct.Section - 1) & " " & Me.LogFrame.GetStructSortNumber(selStruct)
     End Function
 
+    Protected Overrides Sub OnQueryPageSettings(ByVal e As QueryPageSettingsEventArgs)
+        MyBase.OnQueryPageSettings(e)
+        PrintLogFrame.TurnLandscapePreviewPage(Me, e)
+    End Sub
+
     ''' <summary>
     ''' Runs once per print job, so the same document can be previewed and then printed.
     ''' </summary>

@@ -375,6 +375,10 @@ Public Class PrintLogFrame
 
         intRowIndex = 0
         intLastRowY = 0
+        ' Mono's RichTextBox places its characters only once it has a handle (the .NET Framework's
+        ' makes one when a position is asked), so a section title drawn first would print its
+        ' letters on top of each other.
+        RichTextPainter.CreateControl()
 
         Dim intAvailable As Integer
         Dim fltMultiplicator As Single
@@ -458,6 +462,21 @@ Public Class PrintLogFrame
 
     Protected Overrides Sub OnQueryPageSettings(ByVal e As System.Drawing.Printing.QueryPageSettingsEventArgs)
         MyBase.OnQueryPageSettings(e)
+        PrintLogFrame.TurnLandscapePreviewPage(Me, e)
+    End Sub
+
+    ''' <summary>
+    ''' Mono's PreviewPrintController makes each page as high as the paper, ignoring Landscape, so a
+    ''' landscape page was previewed portrait and cut off. Under Mono a previewed landscape page is
+    ''' made on the paper turned, which gives the page the .NET Framework shows.
+    ''' </summary>
+    Friend Shared Sub TurnLandscapePreviewPage(ByVal document As Printing.PrintDocument, ByVal e As Printing.QueryPageSettingsEventArgs)
+        If e.PageSettings.Landscape And document.PrintController.IsPreview And Type.GetType("Mono.Runtime") IsNot Nothing Then
+            With e.PageSettings
+                .PaperSize = New Printing.PaperSize(.PaperSize.PaperName, .PaperSize.Height, .PaperSize.Width)
+                .Landscape = False
+            End With
+        End If
     End Sub
 
     Protected Overrides Sub OnEndPrint(ByVal e As System.Drawing.Printing.PrintEventArgs)
@@ -711,8 +730,9 @@ Public Class PrintLogFrame
         rActCell = New Rectangle(intX, intTopMargin, StructSortWidth + StructRTFWidth, RestHeightOfClippedStruct)
         ' The text rectangle starts BeginHeight above the top margin, so the part already printed
         ' on the previous page lies above the printable area. Drawing resumes at
-        ' LastCharacterOfStruct.
-        rSelCell = New Rectangle(intX + StructSortWidth, intTopMargin - BeginHeightOfClippedStruct, StructRTFWidth, RestHeightOfClippedStruct)
+        ' LastCharacterOfStruct. The rectangle holds the whole text: Mono's RichTextBox scrolls a
+        ' character selected below its height into view, which moved the rest off the page.
+        rSelCell = New Rectangle(intX + StructSortWidth, intTopMargin - BeginHeightOfClippedStruct, StructRTFWidth, BeginHeightOfClippedStruct + RestHeightOfClippedStruct)
 
         With RichTextPainter
             ' A LastCharacterOfStruct of 0 means no resume point was recorded, so no text is
@@ -886,7 +906,7 @@ Public Class PrintLogFrame
 
         'painting ind rtf
         rActCell = New Rectangle(intX, intTopMargin, IndSortWidth + IndRTFWidth, RestHeightOfClippedIndicator)
-        rSelCell = New Rectangle(intX + IndSortWidth, intTopMargin - BeginHeightOfClippedIndicator, IndRTFWidth, RestHeightOfClippedIndicator)
+        rSelCell = New Rectangle(intX + IndSortWidth, intTopMargin - BeginHeightOfClippedIndicator, IndRTFWidth, BeginHeightOfClippedIndicator + RestHeightOfClippedIndicator)
 
         With RichTextPainter
             If Not ClippedIndicator Is Nothing And LastCharacterOfIndicator > 0 Then
@@ -938,7 +958,7 @@ Public Class PrintLogFrame
 
         'paint rscrtf
         rActCell = New Rectangle(intX, intTopMargin, IndSortWidth + IndRTFWidth, RestHeightOfClippedResource)
-        rSelCell = New Rectangle(intX + IndSortWidth, intTopMargin - BeginHeightOfClippedResource, IndRTFWidth, RestHeightOfClippedResource)
+        rSelCell = New Rectangle(intX + IndSortWidth, intTopMargin - BeginHeightOfClippedResource, IndRTFWidth, BeginHeightOfClippedResource + RestHeightOfClippedResource)
 
         With RichTextPainter
             If Not ClippedResource Is Nothing And LastCharacterOfResource > 0 Then
@@ -1067,7 +1087,7 @@ Public Class PrintLogFrame
 
         'painting ver rtf
         rActCell = New Rectangle(intX, intTopMargin, VerSortWidth + VerRTFWidth, RestHeightOfClippedVerificationSource)
-        rSelCell = New Rectangle(intX + VerSortWidth, intTopMargin - BeginHeightOfClippedVerificationSource, VerRTFWidth, RestHeightOfClippedVerificationSource)
+        rSelCell = New Rectangle(intX + VerSortWidth, intTopMargin - BeginHeightOfClippedVerificationSource, VerRTFWidth, BeginHeightOfClippedVerificationSource + RestHeightOfClippedVerificationSource)
 
         With RichTextPainter
             If Not ClippedVerificationSource Is Nothing And LastCharacterOfVerificationSource > 0 Then
@@ -1182,7 +1202,7 @@ Public Class PrintLogFrame
 
         'paint asmrtf
         rActCell = New Rectangle(intX, intTopMargin, AsmSortWidth + AsmRTFWidth, RestHeightOfClippedAssumption)
-        rSelCell = New Rectangle(intX + AsmSortWidth, intTopMargin - BeginHeightOfClippedAssumption, AsmRTFWidth, RestHeightOfClippedAssumption)
+        rSelCell = New Rectangle(intX + AsmSortWidth, intTopMargin - BeginHeightOfClippedAssumption, AsmRTFWidth, BeginHeightOfClippedAssumption + RestHeightOfClippedAssumption)
 
         With RichTextPainter
             If Not ClippedAssumption Is Nothing And LastCharacterOfAssumption > 0 Then

@@ -662,6 +662,7 @@ Public Class PrintPMF
 
     Protected Overrides Sub OnQueryPageSettings(ByVal e As System.Drawing.Printing.QueryPageSettingsEventArgs)
         MyBase.OnQueryPageSettings(e)
+        PrintLogFrame.TurnLandscapePreviewPage(Me, e)
     End Sub
 
     Protected Overrides Sub OnEndPrint(ByVal e As System.Drawing.Printing.PrintEventArgs)

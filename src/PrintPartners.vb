@@ -113,6 +113,11 @@ Public Class PrintPartners
         Next
     End Sub
 
+    Protected Overrides Sub OnQueryPageSettings(ByVal e As QueryPageSettingsEventArgs)
+        MyBase.OnQueryPageSettings(e)
+        PrintLogFrame.TurnLandscapePreviewPage(Me, e)
+    End Sub
+
     ''' <summary>
     ''' Runs once per print job, so the same document can be previewed and then printed.
     ''' </summary>

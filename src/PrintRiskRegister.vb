@@ -150,6 +150,11 @@ Public Class PrintRiskRegister
         Next
     End Sub
 
+    Protected Overrides Sub OnQueryPageSettings(ByVal e As QueryPageSettingsEventArgs)
+        MyBase.OnQueryPageSettings(e)
+        PrintLogFrame.TurnLandscapePreviewPage(Me, e)
+    End Sub
+
     ''' <summary>
     ''' Runs once per print job, so the same document can be previewed and then printed. The page
     ''' is always landscape, with the margins turned with it as in the PMF.
@@ -217,16 +222,17 @@ Public Class PrintRiskRegister
     End Sub
 
     ''' <summary>
-    ''' Makes each sort column as wide as its widest sort number plus 2.
+    ''' Makes each sort column as wide as its widest sort number plus 6: PrintCell draws the text
+    ''' 2 in from the left in a box 4 narrower than the cell.
     ''' </summary>
     Private Sub SetSortWidth(ByVal graphics As Graphics)
         Dim intWidth As Integer
 
         For i As Integer = 0 To Me.PrintList.Count - 1
-            intWidth = CType(graphics.MeasureString(Me.PrintList(i).StructSortNumber, fntNormal).Width + 2, Integer)
+            intWidth = CType(graphics.MeasureString(Me.PrintList(i).StructSortNumber, fntNormal).Width + 6, Integer)
             If intWidth > intStructSortWidth Then intStructSortWidth = intWidth
 
-            intWidth = CType(graphics.MeasureString(Me.PrintList(i).AsmSortNumber, fntNormal).Width + 2, Integer)
+            intWidth = CType(graphics.MeasureString(Me.PrintList(i).AsmSortNumber, fntNormal).Width + 6, Integer)
             If intWidth > intAsmSortWidth Then intAsmSortWidth = intWidth
         Next
     End Sub

@@ -35,6 +35,9 @@ Public Class RTFcellLogFrame
 
             ctl.ScrollBars = RichTextBoxScrollBars.None
             ctl.BeforeFirstStroke = True
+            ' Mono's editor keeps the focus from one cell to the next, so its OnEnter, which takes
+            ' the undo's old value, does not come again for this cell's text.
+            If Type.GetType("Mono.Runtime") IsNot Nothing Then frmLogFrame.UndoBuffer.OldValue = ctl.Rtf
         Catch ex As Exception
         End Try
     End Sub

@@ -19,6 +19,35 @@ Class RTFeditingControlLogFrame
         Me.WordWrap = True
     End Sub
 
+    ''' <summary>
+    ''' Mono's RichTextBox reads the closing \par as one more, empty line, and writes it back as one
+    ''' more \par, so every edit would add a line; that line is dropped, as the .NET Framework's
+    ''' drops it.
+    ''' </summary>
+    Public Shadows Property Rtf() As String
+        Get
+            Return MyBase.Rtf
+        End Get
+        Set(ByVal value As String)
+            MyBase.Rtf = value
+            If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso Me.Text.EndsWith(vbLf) Then
+                Me.Select(Me.TextLength - 1, 1)
+                Me.SelectedText = ""
+            End If
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Mono's RichTextBox can report a redo it then fails on (its undo manager throws); the text is
+    ''' then left as it is, as when there is nothing to redo.
+    ''' </summary>
+    Public Shadows Sub Redo()
+        Try
+            MyBase.Redo()
+        Catch ex As NullReferenceException
+        End Try
+    End Sub
+
 #Region "IDataGridView Members required for editing controls"
 
 

@@ -37,6 +37,8 @@ Public Class RichTextPainter
 
     ''' <summary>
     ''' Nothing is read as an empty text, as the .NET Framework's RichTextBox does (Mono's throws).
+    ''' Mono's reads the closing \par as one more, empty line, and writes it back as one more \par;
+    ''' that line is dropped, as the .NET Framework's drops it.
     ''' </summary>
     Public Shadows Property Rtf() As String
         Get
@@ -45,6 +47,10 @@ Public Class RichTextPainter
         Set(ByVal value As String)
             If value Is Nothing Then value = ""
             MyBase.Rtf = value
+            If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso Me.Text.EndsWith(vbLf) Then
+                Me.Select(Me.TextLength - 1, 1)
+                Me.SelectedText = ""
+            End If
         End Set
     End Property
 
@@ -62,6 +68,32 @@ Public Class RichTextPainter
         End Get
         Set(ByVal value As Font)
             MyBase.SelectionFont = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Mono's RichTextBox gives positions in its scrolled view, and selecting a character scrolls
+    ''' it; the positions here are those of the unscrolled text, whose first character is at Y = 1,
+    ''' as the .NET Framework's are.
+    ''' </summary>
+    Public Shadows Function GetPositionFromCharIndex(ByVal index As Integer) As Point
+        Dim pt As Point = MyBase.GetPositionFromCharIndex(index)
+        pt.Y -= MyBase.GetPositionFromCharIndex(0).Y - 1
+        Return pt
+    End Function
+
+    ''' <summary>
+    ''' Mono's RichTextBox keeps no marker colour per character: its SelectionBackColor is one value
+    ''' for the whole control. Text there reads as unmarked, with the control's back colour, as the
+    ''' .NET Framework's reads text without a marker.
+    ''' </summary>
+    Public Shadows Property SelectionBackColor() As Color
+        Get
+            If Type.GetType("Mono.Runtime") IsNot Nothing Then Return Me.BackColor
+            Return MyBase.SelectionBackColor
+        End Get
+        Set(ByVal value As Color)
+            MyBase.SelectionBackColor = value
         End Set
     End Property
 
@@ -147,6 +179,9 @@ Public Class RichTextPainter
         Me.ScrollBars = RichTextBoxScrollBars.None
         Me.Multiline = True
         Me.WordWrap = True
+        ' Mono's RichTextBox lays out its text only once it has a handle (the .NET Framework's makes
+        ' one when positions are asked for).
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then Me.CreateHandle()
 
     End Sub
 

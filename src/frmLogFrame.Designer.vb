@@ -178,7 +178,7 @@ Partial Class frmLogFrame
         Me.MenuGeneral.Location = New System.Drawing.Point(0, 0)
         Me.MenuGeneral.Name = "MenuGeneral"
         Me.MenuGeneral.Size = New System.Drawing.Size(887, 24)
-        Me.MenuGeneral.TabIndex = 16
+        Me.MenuGeneral.TabIndex = 15
         Me.MenuGeneral.Text = "MenuGeneral"
         '
         'FileToolStripMenuItem
@@ -924,7 +924,7 @@ Partial Class frmLogFrame
         Me.tspStandard.Location = New System.Drawing.Point(3, 24)
         Me.tspStandard.Name = "tspStandard"
         Me.tspStandard.Size = New System.Drawing.Size(372, 27)
-        Me.tspStandard.TabIndex = 18
+        Me.tspStandard.TabIndex = 16
         '
         'NewToolStripButton
         '
@@ -1075,7 +1075,7 @@ Partial Class frmLogFrame
         Me.tspFormatting.Location = New System.Drawing.Point(3, 51)
         Me.tspFormatting.Name = "tspFormatting"
         Me.tspFormatting.Size = New System.Drawing.Size(518, 27)
-        Me.tspFormatting.TabIndex = 15
+        Me.tspFormatting.TabIndex = 17
         Me.tspFormatting.Text = "ToolStrip1"
         '
         'cmbFonts
@@ -1247,7 +1247,7 @@ Partial Class frmLogFrame
         Me.tspLayOut.Location = New System.Drawing.Point(3, 78)
         Me.tspLayOut.Name = "tspLayOut"
         Me.tspLayOut.Size = New System.Drawing.Size(420, 27)
-        Me.tspLayOut.TabIndex = 17
+        Me.tspLayOut.TabIndex = 18
         '
         'cmbShowIndOrMeans
         '
