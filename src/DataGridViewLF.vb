@@ -395,6 +395,11 @@ Partial Public Class DataGridViewLF
 
     'Checked: resets the grid to a default state
     Sub Reload()
+        ' An edit still open belongs to the rows before the reload: it is dropped, not written
+        ' into the reloaded rows.
+        CancelEdit()
+        rowEditByUser = Nothing
+        intRowEditFlag = -1
         Grid.LoadSections()
         Me.RowCount = Grid.Count
         ' Unlike ShowColumns, Reload also resets RowModifyIndex.

@@ -1,5 +1,3 @@
-Imports System.Drawing.Printing
-
 ''' <summary>
 ''' View > Planning: the planning of the entire project, every activity and key moment of every
 ''' output against time from the project's first to its last event. PrintPlanning draws it; this
@@ -23,22 +21,8 @@ Public Class DialogPlanning
             .PeriodUntil = frmLogFrame.LogFrame.PeriodEnd
         End With
 
-        AddHandler theDoc.QueryPageSettings, AddressOf Planning_QueryPageSettings
         PrintPreviewControlPlanning.Document = theDoc
 
-    End Sub
-
-    ''' <summary>
-    ''' Mono's preview makes every page in the paper's portrait size, whatever Landscape says. The
-    ''' landscape page is handed over as the paper turned instead, which is the same page on .NET.
-    ''' </summary>
-    Private Sub Planning_QueryPageSettings(ByVal sender As Object, ByVal e As QueryPageSettingsEventArgs)
-        With e.PageSettings
-            If .Landscape Then
-                .PaperSize = New PaperSize(.PaperSize.PaperName, .PaperSize.Height, .PaperSize.Width)
-                .Landscape = False
-            End If
-        End With
     End Sub
 
     Private Sub Close_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Close_Button.Click

@@ -375,10 +375,6 @@ Public Class PrintLogFrame
 
         intRowIndex = 0
         intLastRowY = 0
-        ' Mono's RichTextBox places its characters only once it has a handle (the .NET Framework's
-        ' makes one when a position is asked), so a section title drawn first would print its
-        ' letters on top of each other.
-        RichTextPainter.CreateControl()
 
         Dim intAvailable As Integer
         Dim fltMultiplicator As Single
@@ -462,7 +458,7 @@ Public Class PrintLogFrame
 
     Protected Overrides Sub OnQueryPageSettings(ByVal e As System.Drawing.Printing.QueryPageSettingsEventArgs)
         MyBase.OnQueryPageSettings(e)
-        PrintLogFrame.TurnLandscapePreviewPage(Me, e)
+        TurnLandscapePreviewPage(Me, e)
     End Sub
 
     ''' <summary>
@@ -730,9 +726,8 @@ Public Class PrintLogFrame
         rActCell = New Rectangle(intX, intTopMargin, StructSortWidth + StructRTFWidth, RestHeightOfClippedStruct)
         ' The text rectangle starts BeginHeight above the top margin, so the part already printed
         ' on the previous page lies above the printable area. Drawing resumes at
-        ' LastCharacterOfStruct. The rectangle holds the whole text: Mono's RichTextBox scrolls a
-        ' character selected below its height into view, which moved the rest off the page.
-        rSelCell = New Rectangle(intX + StructSortWidth, intTopMargin - BeginHeightOfClippedStruct, StructRTFWidth, BeginHeightOfClippedStruct + RestHeightOfClippedStruct)
+        ' LastCharacterOfStruct.
+        rSelCell = New Rectangle(intX + StructSortWidth, intTopMargin - BeginHeightOfClippedStruct, StructRTFWidth, RestHeightOfClippedStruct)
 
         With RichTextPainter
             ' A LastCharacterOfStruct of 0 means no resume point was recorded, so no text is
@@ -906,7 +901,7 @@ Public Class PrintLogFrame
 
         'painting ind rtf
         rActCell = New Rectangle(intX, intTopMargin, IndSortWidth + IndRTFWidth, RestHeightOfClippedIndicator)
-        rSelCell = New Rectangle(intX + IndSortWidth, intTopMargin - BeginHeightOfClippedIndicator, IndRTFWidth, BeginHeightOfClippedIndicator + RestHeightOfClippedIndicator)
+        rSelCell = New Rectangle(intX + IndSortWidth, intTopMargin - BeginHeightOfClippedIndicator, IndRTFWidth, RestHeightOfClippedIndicator)
 
         With RichTextPainter
             If Not ClippedIndicator Is Nothing And LastCharacterOfIndicator > 0 Then
@@ -958,7 +953,7 @@ Public Class PrintLogFrame
 
         'paint rscrtf
         rActCell = New Rectangle(intX, intTopMargin, IndSortWidth + IndRTFWidth, RestHeightOfClippedResource)
-        rSelCell = New Rectangle(intX + IndSortWidth, intTopMargin - BeginHeightOfClippedResource, IndRTFWidth, BeginHeightOfClippedResource + RestHeightOfClippedResource)
+        rSelCell = New Rectangle(intX + IndSortWidth, intTopMargin - BeginHeightOfClippedResource, IndRTFWidth, RestHeightOfClippedResource)
 
         With RichTextPainter
             If Not ClippedResource Is Nothing And LastCharacterOfResource > 0 Then
@@ -1087,7 +1082,7 @@ Public Class PrintLogFrame
 
         'painting ver rtf
         rActCell = New Rectangle(intX, intTopMargin, VerSortWidth + VerRTFWidth, RestHeightOfClippedVerificationSource)
-        rSelCell = New Rectangle(intX + VerSortWidth, intTopMargin - BeginHeightOfClippedVerificationSource, VerRTFWidth, BeginHeightOfClippedVerificationSource + RestHeightOfClippedVerificationSource)
+        rSelCell = New Rectangle(intX + VerSortWidth, intTopMargin - BeginHeightOfClippedVerificationSource, VerRTFWidth, RestHeightOfClippedVerificationSource)
 
         With RichTextPainter
             If Not ClippedVerificationSource Is Nothing And LastCharacterOfVerificationSource > 0 Then
@@ -1202,7 +1197,7 @@ Public Class PrintLogFrame
 
         'paint asmrtf
         rActCell = New Rectangle(intX, intTopMargin, AsmSortWidth + AsmRTFWidth, RestHeightOfClippedAssumption)
-        rSelCell = New Rectangle(intX + AsmSortWidth, intTopMargin - BeginHeightOfClippedAssumption, AsmRTFWidth, BeginHeightOfClippedAssumption + RestHeightOfClippedAssumption)
+        rSelCell = New Rectangle(intX + AsmSortWidth, intTopMargin - BeginHeightOfClippedAssumption, AsmRTFWidth, RestHeightOfClippedAssumption)
 
         With RichTextPainter
             If Not ClippedAssumption Is Nothing And LastCharacterOfAssumption > 0 Then
