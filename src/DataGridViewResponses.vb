@@ -98,6 +98,10 @@ Public Class DataGridViewResponses
     ''' scratch on each call.
     ''' </summary>
     Public Overridable Sub LoadColumns()
+        ' Mono's bound grid gives the row of a response being added no cells for columns added
+        ' later, and fails on it; there the rows are built again from the responses instead.
+        Dim objDataSource As Object = DataSource
+        If Type.GetType("Mono.Runtime") IsNot Nothing And objDataSource IsNot Nothing Then DataSource = Nothing
         Columns.Clear()
 
         Dim colLogFramer As New RTFcolumnLogFrame
@@ -219,6 +223,7 @@ Public Class DataGridViewResponses
         ' Columns(0) is Label1 only when ShowLabels is set; otherwise the first column added above
         ' takes the fill.
         Columns(0).AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.Fill
+        If Type.GetType("Mono.Runtime") IsNot Nothing And objDataSource IsNot Nothing Then DataSource = objDataSource
 
     End Sub
 

@@ -75,6 +75,13 @@ Public Class DataGridViewResponsesBoolean
                     End With
                 End If
             End If
+            ' Responses written before the classes existed get an answer for each class, as a new
+            ' response does, so that ticking one finds its entry.
+            For Each resp As Response In CurrentIndicator.Responses
+                For intCounter = resp.BooleanResponses.Count To CurrentIndicator.ResponseClasses.Count - 1
+                    resp.BooleanResponses.Add(New BooleanResponse)
+                Next
+            Next
 
             Dim blnClassValuesSet As Boolean
             blnClassValuesSet = CurrentIndicator.ResponseClasses.ClassValuesSet

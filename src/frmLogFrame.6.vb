@@ -422,6 +422,8 @@ Partial Public Class frmLogFrame
         If Result Then
           With dgLogFrame
             .Grid.LoadSections()
+            ' The rows must match the rebuilt sections before their titles are protected.
+            .RowCount = .Grid.Count
             .RedrawCellImages()
             .SectionTitles_Protect()
           End With

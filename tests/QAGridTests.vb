@@ -1,0 +1,35 @@
+Imports BrareDex.LogFramer
+
+''' <summary>
+''' Hands-on QA of the log-frame grid: a removal that is undone and redone leaves the grid with as
+''' many rows as its sections hold.
+''' </summary>
+Public Class QAGridTests
+
+    <Fact>
+    Public Sub GoalRemoval_RedoneAfterUndo_LeavesTheGridRowsInLineWithItsSections()
+        Dim frm As frmLogFrame = BrareDex.LogFramer.My.MyProject.Forms.frmLogFrame
+        If Not frm.Visible Then frm.Show()
+        Application.DoEvents()
+        frm.ClearUndo()
+        frm.LogFrame = New LogFrame
+        frm.dgLogFrame.LogFrame = frm.LogFrame
+        frm.LogFrame.AddNewStruct(LogFrame.SectionTypes.GoalsSection).SetText("Health improves")
+        frm.LogFrame.AddNewStruct(LogFrame.SectionTypes.GoalsSection).SetText("Schools open")
+        frm.dgLogFrame.Reload()
+        Dim objGoal As Goal = frm.LogFrame.Goals(1)
+
+        ' The user deletes the second goal; the deletion is recorded as DeleteCells records it.
+        frm.SetUndoBuffer(objGoal.Guid, 11, "Goal 2", eUndoActionList.Remove, Nothing, objGoal, frm.LogFrame.Goals, 1, "")
+        frm.AddToUndoList()
+        frm.dgLogFrame.Grid.RemoveStruct(objGoal)
+        frm.dgLogFrame.Reload()
+
+        frm.Undo(0)
+        Assert.Equal(2, frm.LogFrame.Goals.Count)
+        frm.Redo(0)
+        Assert.Equal(1, frm.LogFrame.Goals.Count)
+        Assert.Equal(frm.dgLogFrame.Grid.Count, frm.dgLogFrame.RowCount)
+    End Sub
+
+End Class
