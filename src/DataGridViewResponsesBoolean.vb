@@ -38,6 +38,9 @@ Public Class DataGridViewResponsesBoolean
     Public Overrides Sub LoadColumns()
         Dim intCounter As Integer
 
+        ' Mono empties the rows before it moves the current cell off them, and fails on the
+        ' row it no longer has; without a current cell there is nothing to move.
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then CurrentCell = Nothing
         Me.Columns.Clear()
         Dim columnLabel1 As New RTFcolumnLogFrame
         If ShowLabels Then
@@ -437,7 +440,9 @@ Public Class DataGridViewResponsesBoolean
             .MinimumWidth = 120
             .FillWeight = 60
         End With
-        Me.Columns.Insert(CurrentCell.ColumnIndex, column)
+        ' Mono inserts the column without a cell in the rows there already, and fails on them;
+        ' there the columns are built again from the classes.
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then LoadColumns() Else Me.Columns.Insert(CurrentCell.ColumnIndex, column)
 
         With frmLogFrame.UndoBuffer
             .Guid = rc.Guid

@@ -42,6 +42,9 @@ Public Class DataGridViewResponsesScales
         Dim rangecol As DataGridViewTextBoxColumn
         Dim iterRespCls As ResponseClass
         Dim intCounter As Integer
+        ' Mono empties the rows before it moves the current cell off them, and fails on the
+        ' row it no longer has; without a current cell there is nothing to move.
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then CurrentCell = Nothing
         Columns.Clear()
         objCol = New RTFcolumnLogFrame
         If ShowLabels Then
@@ -174,9 +177,43 @@ Public Class DataGridViewResponsesScales
         End If
         ' Column 0 is Label1 when labels are shown, otherwise the first class column.
         Columns(0).AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
+        ' Responses written under another question type have no answers for these classes yet;
+        ' they get them as a new response does.
+        For Each objResp As Response In CurrentIndicator.Responses
+            If objResp.IntegerResponses.Count = 0 Then AddIntegerResponses(objResp)
+        Next
         ' The extra row is where a new response is entered; CellValuePushed creates it on first
         ' input.
         RowCount = CurrentIndicator.Responses.Count + 1
+    End Sub
+
+    ''' <summary>
+    ''' The answers a response starts with under the current type, one per class or a pair.
+    ''' </summary>
+    Private Sub AddIntegerResponses(ByVal objResp As Response)
+        If CurrentIndicator.ResponseType = 30 Then
+            For intIndex As Integer = 0 To CurrentIndicator.ResponseClasses.Count - 1
+                Dim objIntResp As New IntegerResponse
+                objResp.IntegerResponses.Add(objIntResp)
+            Next
+        ElseIf CurrentIndicator.ResponseType = 33 Then
+            ' The first target is the response's one-based position: a third response starts as
+            ' (3, 0).
+            objResp.IntegerResponses.Add(New IntegerResponse(CurrentIndicator.Responses.IndexOf(objResp) + 1))
+            objResp.IntegerResponses.Add(New IntegerResponse(0))
+        ElseIf CurrentIndicator.ResponseType = 34 _
+               Or CurrentIndicator.ResponseType = 32 Then
+            ' Likert and bipolar rows start with targets 1..n, one per class.
+            For intIndex As Integer = 0 To CurrentIndicator.ResponseClasses.Count - 1
+                Dim objIntResp As New IntegerResponse
+                objIntResp.Target = intIndex + 1
+                objResp.IntegerResponses.Add(objIntResp)
+            Next
+        ElseIf CurrentIndicator.ResponseType = 35 Then
+            ' Type 35 rows start as (1, 0), matching the single editable first column.
+            objResp.IntegerResponses.Add(New IntegerResponse(1))
+            objResp.IntegerResponses.Add(New IntegerResponse(0))
+        End If
     End Sub
 
     Protected Overrides Sub OnCellClick(ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
@@ -465,7 +502,9 @@ Public Class DataGridViewResponsesScales
             End With
             ' The column goes in front of the current one, matching the model's Insert at
             ' intClassIndex.
-            Me.Columns.Insert(Me.CurrentCell.ColumnIndex, rangecol)
+            ' Mono inserts the column without a cell in the rows there already, and fails on them;
+            ' there the columns are built again from the classes.
+            If Type.GetType("Mono.Runtime") IsNot Nothing Then LoadColumns() Else Me.Columns.Insert(Me.CurrentCell.ColumnIndex, rangecol)
             With frmLogFrame.UndoBuffer
                 .Guid = objRespCls.Guid
                 .ObjectType = 25
@@ -655,29 +694,7 @@ Public Class DataGridViewResponsesScales
             'Add new response
             Dim objNewResp As New Response
             CurrentIndicator.Responses.Add(objNewResp)
-            If CurrentIndicator.ResponseType = 30 Then
-                For intIndex As Integer = 0 To CurrentIndicator.ResponseClasses.Count - 1
-                    Dim objIntResp As New IntegerResponse
-                    objNewResp.IntegerResponses.Add(objIntResp)
-                Next
-            ElseIf CurrentIndicator.ResponseType = 33 Then
-                ' The first target is the new response's one-based position, since Add ran above:
-                ' a third response starts as (3, 0).
-                objNewResp.IntegerResponses.Add(New IntegerResponse(CurrentIndicator.Responses.Count))
-                objNewResp.IntegerResponses.Add(New IntegerResponse(0))
-            ElseIf CurrentIndicator.ResponseType = 34 _
-                   Or CurrentIndicator.ResponseType = 32 Then
-                ' Likert and bipolar rows start with targets 1..n, one per class.
-                For intIndex As Integer = 0 To CurrentIndicator.ResponseClasses.Count - 1
-                    Dim objIntResp As New IntegerResponse
-                    objIntResp.Target = intIndex + 1
-                    objNewResp.IntegerResponses.Add(objIntResp)
-                Next
-            ElseIf CurrentIndicator.ResponseType = 35 Then
-                ' Type 35 rows start as (1, 0), matching the single editable first column.
-                objNewResp.IntegerResponses.Add(New IntegerResponse(1))
-                objNewResp.IntegerResponses.Add(New IntegerResponse(0))
-            End If
+            AddIntegerResponses(objNewResp)
             objResp = objNewResp
             With frmLogFrame.UndoBuffer
                 .Guid = objResp.Guid

@@ -159,6 +159,8 @@ Partial Public Class frmLogFrame
         ' UserSelected marks that the next index change came from the drop-down, so an index set
         ' in code neither writes the setting nor reloads the grid.
         UserSelected = True
+        ' Mono raises SelectedIndexChanged before DropDownClosed, so there the pick is applied here.
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then cmbShowIndOrMeans_SelectedIndexChanged(sender, e)
     End Sub
 
     Private Sub cmbShowIndOrMeans_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbShowIndOrMeans.SelectedIndexChanged
