@@ -171,13 +171,13 @@ Imports System.Xml.Serialization
     ''' </summary>
     Public ReadOnly Property FirstEvent
         Get
-            ' If there is no ProjectBeginning key moment, the seed is Date.MinValue. No activity
-            ' date can be earlier, so the result stays Date.MinValue.
+            ' If there is no ProjectBeginning key moment, the seed is Date.MinValue and the first
+            ' dated activity sets it; undated activities (Date.MinValue) are passed over.
             Dim firstEventDate As Date = StartDate
             For Each purp As Purpose In Me.Purposes
                 For Each out As Output In purp.Outputs
                     For Each act As Activity In out.Activities
-                        If act.ExactStartDate < firstEventDate Then
+                        If act.ExactStartDate > Date.MinValue And (firstEventDate = Nothing Or act.ExactStartDate < firstEventDate) Then
                             firstEventDate = act.ExactStartDate
                         End If
                     Next
@@ -212,8 +212,9 @@ Imports System.Xml.Serialization
             If Me.StartDate > Nothing Then datReturn = Me.StartDate
             ' The result is the earlier of StartDate and the first activity start. For example, a
             ' start of 1 March and an activity on 15 February give 15 February. With no
-            ' ProjectBeginning key moment, the result is Date.MinValue.
-            If Me.FirstEvent > Date.MinValue And Me.StartDate > Me.FirstEvent Then datReturn = Me.FirstEvent
+            ' ProjectBeginning key moment, the first activity start is the period start, as
+            ' PeriodEnd does with the last activity end.
+            If Me.FirstEvent > Date.MinValue And (datReturn = Nothing Or Me.StartDate > Me.FirstEvent) Then datReturn = Me.FirstEvent
             Return datReturn
         End Get
     End Property
