@@ -227,7 +227,11 @@ Class RTFeditingControlLogFrame
     ''' </summary>
     Protected Overrides Sub OnClick(ByVal e As System.EventArgs)
         MyBase.OnClick(e)
-        ButtonSelect(MyBase.SelectionFont)
+        ' Mono's RichTextBox has no font to give at the end of its text; the toolbar then stays.
+        Try
+            ButtonSelect(MyBase.SelectionFont)
+        Catch ex As NullReferenceException
+        End Try
     End Sub
     ''' <summary>
     ''' In a DataGridViewLF, RowModifyIndex holds the current row while there is text, and -1 once

@@ -92,7 +92,12 @@ Public Class ucListViewEmails
     ''' </summary>
     Public Sub SendEmail()
         If SelectedEmail IsNot Nothing Then
-            Process.Start("mailto:" & SelectedEmail.EmailAddress)
+            ' The system opens the address; a machine without a mail client or browser says so.
+            Try
+                Process.Start("mailto:" & SelectedEmail.EmailAddress)
+            Catch ex As System.ComponentModel.Win32Exception
+                MessageBox.Show(ex.Message)
+            End Try
         End If
     End Sub
 

@@ -95,7 +95,12 @@ Public Class ucListViewWebsites
         If SelectedWebsite IsNot Nothing Then
             Dim strUrl As String = SelectedWebsite.Url
             If Not strUrl.Contains("://") Then strUrl = "http://" & strUrl
-            Process.Start(strUrl)
+            ' The system opens the address; a machine without a mail client or browser says so.
+            Try
+                Process.Start(strUrl)
+            Catch ex As System.ComponentModel.Win32Exception
+                MessageBox.Show(ex.Message)
+            End Try
         End If
     End Sub
 
