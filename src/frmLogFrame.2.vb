@@ -182,8 +182,13 @@ Partial Public Class frmLogFrame
                     CurrentDataGridView.BeginEdit(False)
                     ctl = CurrentDataGridView.EditingControl
 
-                    ' Reapply the selection.
-                    If ctl IsNot Nothing Then ctl.Select(start, length)
+                    ' Reapply the selection. Mono tells of the selection while it is still being
+                    ' set, so the grid is given the whole of it again.
+                    If ctl IsNot Nothing Then
+                        ctl.Select(start, length)
+                        CType(CurrentDataGridView, DataGridViewBaseClass).EditTextStart = start
+                        CType(CurrentDataGridView, DataGridViewBaseClass).EditTextLength = length
+                    End If
                 End If
                 Return ctl
             Else
