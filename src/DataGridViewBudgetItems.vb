@@ -486,6 +486,15 @@ Public Class DataGridViewBudgetItems
         intRowModify = Me.RowCount - 1
     End Sub
 
+    ''' <summary>
+    ''' Mono's grid raises no NewRowNeeded; the UserAddedRow it raises on entering the entry row
+    ''' stands in for it there.
+    ''' </summary>
+    Protected Overrides Sub OnUserAddedRow(ByVal e As System.Windows.Forms.DataGridViewRowEventArgs)
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then OnNewRowNeeded(e)
+        MyBase.OnUserAddedRow(e)
+    End Sub
+
     Protected Overrides Sub OnCellClick(ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
         MyBase.OnCellClick(e)
         SetUndoBuffer()

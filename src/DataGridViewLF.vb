@@ -370,7 +370,11 @@ Partial Public Class DataGridViewLF
     ''' settings. It then clears cached images, protects title rows and sets every row height.
     ''' </summary>
     Sub ShowColumns()
-
+        ' An edit still open is ended first: its text is in the log frame already, and the rows
+        ' are rebuilt from there.
+        EndEdit()
+        rowEditByUser = Nothing
+        intRowEditFlag = -1
         Grid.LoadSections()
         ' RowCount must match Grid.Count before SectionTitles_Protect, which reads Grid by row
         ' index.
@@ -391,6 +395,17 @@ Partial Public Class DataGridViewLF
 
         Me.Invalidate()
 
+    End Sub
+
+    ''' <summary>
+    ''' The reload that follows a committed row: rows that the commit added above the current cell
+    ''' move that cell down with them, so it stays on the row the user went to.
+    ''' </summary>
+    Sub ReloadAfterCommit(ByVal intRowCommitted As Integer)
+        Dim intCount As Integer = Grid.Count
+        Dim intCol As Integer = CurrentCell.ColumnIndex, intRow As Integer = CurrentCell.RowIndex
+        Reload()
+        If intRow > intRowCommitted Then CurrentCell = Me(intCol, intRow + Grid.Count - intCount)
     End Sub
 
     'Checked: resets the grid to a default state

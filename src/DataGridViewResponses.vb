@@ -628,6 +628,39 @@ Public Class DataGridViewResponses
     Protected Overrides Sub OnUserAddedRow(ByVal e As DataGridViewRowEventArgs)
         If Type.GetType("Mono.Runtime") IsNot Nothing And DataSource IsNot Nothing Then CurrentCell = Nothing
         MyBase.OnUserAddedRow(e)
+        If Type.GetType("Mono.Runtime") IsNot Nothing And DataSource IsNot Nothing Then lstNewResponses.Add(CType(DataSource, BindingSource).Current)
+    End Sub
+
+    ''' <summary>
+    ''' Mono's bound grid adds a response each time its new row is entered and keeps it when the row
+    ''' is left unedited, where .NET drops it; here such responses are dropped once the new row is
+    ''' left, and the rows are built again from the responses.
+    ''' </summary>
+    Private lstNewResponses As New List(Of Response)
+
+    Protected Overrides Sub OnRowValidated(ByVal e As DataGridViewCellEventArgs)
+        MyBase.OnRowValidated(e)
+        If lstNewResponses.Count > 0 Then BeginInvoke(New MethodInvoker(AddressOf RemoveUneditedResponses))
+    End Sub
+
+    Private Sub RemoveUneditedResponses()
+        If lstNewResponses.Count = 0 Or IsCurrentCellInEditMode Or (CurrentRow IsNot Nothing AndAlso CurrentRow.Index = NewRowIndex) Then Exit Sub
+        For Each selResponse As Response In lstNewResponses
+            If String.IsNullOrEmpty(selResponse.Label1) And String.IsNullOrEmpty(selResponse.WhiteSpace) And selResponse.NrDecimals = 0 Then CurrentIndicator.Responses.Remove(selResponse)
+        Next
+        lstNewResponses.Clear()
+        If CurrentCell Is Nothing Then ReloadRowsMono(-1, -1) Else ReloadRowsMono(CurrentCell.RowIndex, CurrentCell.ColumnIndex)
+    End Sub
+
+    Private Sub ReloadRowsMono(ByVal intRow As Integer, ByVal intColumn As Integer)
+        ' Mono still takes the new row as being added; left so, typing in it is never committed.
+        GetType(DataGridView).GetField("new_row_editing", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(Me, False)
+        Dim objDataSource As Object = DataSource
+        DataSource = Nothing
+        CType(objDataSource, BindingSource).ResetBindings(False)
+        DataSource = objDataSource
+        If intRow >= NewRowIndex Then intRow = NewRowIndex - 1
+        If intRow >= 0 And intColumn >= 0 Then CurrentCell = Item(intColumn, intRow)
     End Sub
 
     Protected Overrides Sub OnEnter(ByVal e As System.EventArgs)
@@ -662,7 +695,12 @@ Public Class DataGridViewResponses
             End With
             frmLogFrame.AddToUndoList()
 
-            Rows.Remove(CurrentRow)
+            If Type.GetType("Mono.Runtime") IsNot Nothing And DataSource IsNot Nothing Then
+                CurrentIndicator.Responses.Remove(resp)
+                ReloadRowsMono(rowIndex, CurrentCell.ColumnIndex)
+            Else
+                Rows.Remove(CurrentRow)
+            End If
         End If
 
     End Sub

@@ -38,7 +38,7 @@ Public Class GridRows
         Set(ByVal value As GridRow)
             value.GridRows = Me
             List.Item(index) = value
-            If Datagridview.RowModifyIndex > -1 And Datagridview.IsHandleCreated Then Datagridview.BeginInvoke(New MethodInvoker(AddressOf Datagridview.Reload))
+            If Datagridview.RowModifyIndex > -1 And Datagridview.IsHandleCreated Then Datagridview.BeginInvoke(New Action(Of Integer)(AddressOf Datagridview.ReloadAfterCommit), index)
         End Set
     End Property
 

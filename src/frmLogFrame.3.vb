@@ -711,8 +711,9 @@ Partial Public Class frmLogFrame
 
     Private Sub HideEmptyCellsToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles HideEmptyCellsToolStripMenuItem.Click
         HideEmptyCells()
-        ' Sections are rebuilt after the setting changes so the grid picks up the new value.
-        dgLogFrame.Grid.LoadSections()
+        ' Sections are rebuilt after the setting changes, and the grid shows them, as the toolbar
+        ' button does.
+        dgLogFrame.ShowColumns()
     End Sub
 
     Public Sub HideEmptyCells()

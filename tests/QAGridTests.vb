@@ -32,4 +32,27 @@ Public Class QAGridTests
         Assert.Equal(frm.dgLogFrame.Grid.Count, frm.dgLogFrame.RowCount)
     End Sub
 
+    <Fact>
+    Public Sub HideEmptyCellsMenu_ShowsTheRebuiltRowsInTheGrid()
+        Dim frm As frmLogFrame = BrareDex.LogFramer.My.MyProject.Forms.frmLogFrame
+        If Not frm.Visible Then frm.Show()
+        Application.DoEvents()
+        frm.LogFrame = New LogFrame
+        frm.dgLogFrame.LogFrame = frm.LogFrame
+        frm.LogFrame.AddNewStruct(LogFrame.SectionTypes.GoalsSection).SetText("Health improves")
+        frm.dgLogFrame.Reload()
+        frm.buttonHideNew_Set()
+        Dim intShown As Integer = frm.dgLogFrame.RowCount
+
+        frm.HideEmptyCellsToolStripMenuItem.PerformClick()
+        Try
+            Assert.True(BrareDex.LogFramer.My.MySettings.Default.setHideEmptyCells)
+            Assert.Equal(frm.dgLogFrame.Grid.Count, frm.dgLogFrame.RowCount)
+            Assert.True(frm.dgLogFrame.RowCount < intShown)
+        Finally
+            frm.HideEmptyCellsToolStripMenuItem.PerformClick()
+        End Try
+        Assert.Equal(intShown, frm.dgLogFrame.RowCount)
+    End Sub
+
 End Class
