@@ -360,7 +360,8 @@ Public Class DataGridViewBudgetItems
             If namePropertyFromGridColumn <> "RTF" Then
                 With frmLogFrame.UndoBuffer
                     .ActionIndex = intActionIndex
-                    If namePropertyFromGridColumn <> "RTF" Then .NewValue = e.Value
+                    ' The unit cost is recorded as the Currency the property takes, so redo can set it.
+                    If namePropertyFromGridColumn = "UnitCost" Then .NewValue = curValue Else .NewValue = e.Value
                     .OldValue = objOldValue
                     .PropertyName = strPropertyName
                 End With

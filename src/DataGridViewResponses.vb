@@ -764,6 +764,8 @@ Public Class DataGridViewResponses
         Dim strColName As String = Columns(e.ColumnIndex).Name
         With frmLogFrame.UndoBuffer
             Dim resp As Response = CurrentIndicator.Responses(e.RowIndex)
+            ' Mono validates a cell before pushing its value, so the new row's response is not made yet.
+            If resp Is Nothing Then Exit Sub
             If Not boolNewResponse Then
                 Select Case strColName
                     ' Range and Target changes are recorded by SetRanges, so no new value is taken
