@@ -644,7 +644,7 @@ Public Class DataGridViewResponses
     End Sub
 
     Private Sub RemoveUneditedResponses()
-        If lstNewResponses.Count = 0 Or IsCurrentCellInEditMode Or (CurrentRow IsNot Nothing AndAlso CurrentRow.Index = NewRowIndex) Then Exit Sub
+        If lstNewResponses.Count = 0 Or IsCurrentCellInEditMode Or (CurrentRow IsNot Nothing AndAlso CurrentRow.Index = NewRowIndex AndAlso ContainsFocus) Then Exit Sub
         For Each selResponse As Response In lstNewResponses
             If String.IsNullOrEmpty(selResponse.Label1) And String.IsNullOrEmpty(selResponse.WhiteSpace) And selResponse.NrDecimals = 0 Then CurrentIndicator.Responses.Remove(selResponse)
         Next
