@@ -33,7 +33,7 @@ Public Class DataGridViewBaseClass
     ''' </summary>
     Protected Overrides Sub OnRowLeave(ByVal e As DataGridViewCellEventArgs)
         MyBase.OnRowLeave(e)
-        If Type.GetType("Mono.Runtime") IsNot Nothing Then OnRowValidated(e)
+        If RunsOnMono Then OnRowValidated(e)
     End Sub
 
 End Class

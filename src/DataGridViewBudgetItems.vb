@@ -492,7 +492,7 @@ Public Class DataGridViewBudgetItems
     ''' stands in for it there.
     ''' </summary>
     Protected Overrides Sub OnUserAddedRow(ByVal e As System.Windows.Forms.DataGridViewRowEventArgs)
-        If Type.GetType("Mono.Runtime") IsNot Nothing Then OnNewRowNeeded(e)
+        If RunsOnMono Then OnNewRowNeeded(e)
         MyBase.OnUserAddedRow(e)
     End Sub
 

@@ -473,7 +473,7 @@ Partial Public Class DataGridViewLF
         ' Mono's grid keeps the focus while a cell is edited and hands each key on to the editor
         ' itself; the keys that the editor claims (the caret's) then stay with the editor, as the
         ' .NET Framework's grid leaves them, instead of moving to another cell.
-        If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso EditingControl IsNot Nothing Then
+        If RunsOnMono AndAlso EditingControl IsNot Nothing Then
             If CType(EditingControl, IDataGridViewEditingControl).EditingControlWantsInputKey(e.KeyData, False) Then Return True
         End If
         Return MyBase.ProcessDataGridViewKey(e)

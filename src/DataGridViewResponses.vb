@@ -101,7 +101,7 @@ Public Class DataGridViewResponses
         ' Mono's bound grid gives the row of a response being added no cells for columns added
         ' later, and fails on it; there the rows are built again from the responses instead.
         Dim objDataSource As Object = DataSource
-        If Type.GetType("Mono.Runtime") IsNot Nothing And objDataSource IsNot Nothing Then DataSource = Nothing
+        If RunsOnMono And objDataSource IsNot Nothing Then DataSource = Nothing
         Columns.Clear()
 
         Dim colLogFramer As New RTFcolumnLogFrame
@@ -223,7 +223,7 @@ Public Class DataGridViewResponses
         ' Columns(0) is Label1 only when ShowLabels is set; otherwise the first column added above
         ' takes the fill.
         Columns(0).AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.Fill
-        If Type.GetType("Mono.Runtime") IsNot Nothing And objDataSource IsNot Nothing Then DataSource = objDataSource
+        If RunsOnMono And objDataSource IsNot Nothing Then DataSource = objDataSource
 
     End Sub
 
@@ -626,9 +626,9 @@ Public Class DataGridViewResponses
     ''' nothing to move.
     ''' </summary>
     Protected Overrides Sub OnUserAddedRow(ByVal e As DataGridViewRowEventArgs)
-        If Type.GetType("Mono.Runtime") IsNot Nothing And DataSource IsNot Nothing Then CurrentCell = Nothing
+        If RunsOnMono And DataSource IsNot Nothing Then CurrentCell = Nothing
         MyBase.OnUserAddedRow(e)
-        If Type.GetType("Mono.Runtime") IsNot Nothing And DataSource IsNot Nothing Then lstNewResponses.Add(CType(DataSource, BindingSource).Current)
+        If RunsOnMono And DataSource IsNot Nothing Then lstNewResponses.Add(CType(DataSource, BindingSource).Current)
     End Sub
 
     ''' <summary>
@@ -695,7 +695,7 @@ Public Class DataGridViewResponses
             End With
             frmLogFrame.AddToUndoList()
 
-            If Type.GetType("Mono.Runtime") IsNot Nothing And DataSource IsNot Nothing Then
+            If RunsOnMono And DataSource IsNot Nothing Then
                 CurrentIndicator.Responses.Remove(resp)
                 ReloadRowsMono(rowIndex, CurrentCell.ColumnIndex)
             Else

@@ -40,7 +40,7 @@ Public Class DataGridViewResponsesBoolean
 
         ' Mono empties the rows before it moves the current cell off them, and fails on the
         ' row it no longer has; without a current cell there is nothing to move.
-        If Type.GetType("Mono.Runtime") IsNot Nothing Then CurrentCell = Nothing
+        If RunsOnMono Then CurrentCell = Nothing
         Me.Columns.Clear()
         Dim columnLabel1 As New RTFcolumnLogFrame
         If ShowLabels Then
@@ -442,7 +442,7 @@ Public Class DataGridViewResponsesBoolean
         End With
         ' Mono inserts the column without a cell in the rows there already, and fails on them;
         ' there the columns are built again from the classes.
-        If Type.GetType("Mono.Runtime") IsNot Nothing Then LoadColumns() Else Me.Columns.Insert(CurrentCell.ColumnIndex, column)
+        If RunsOnMono Then LoadColumns() Else Me.Columns.Insert(CurrentCell.ColumnIndex, column)
 
         With frmLogFrame.UndoBuffer
             .Guid = rc.Guid

@@ -44,7 +44,7 @@ Public Class DataGridViewResponsesScales
         Dim intCounter As Integer
         ' Mono empties the rows before it moves the current cell off them, and fails on the
         ' row it no longer has; without a current cell there is nothing to move.
-        If Type.GetType("Mono.Runtime") IsNot Nothing Then CurrentCell = Nothing
+        If RunsOnMono Then CurrentCell = Nothing
         Columns.Clear()
         objCol = New RTFcolumnLogFrame
         If ShowLabels Then
@@ -504,7 +504,7 @@ Public Class DataGridViewResponsesScales
             ' intClassIndex.
             ' Mono inserts the column without a cell in the rows there already, and fails on them;
             ' there the columns are built again from the classes.
-            If Type.GetType("Mono.Runtime") IsNot Nothing Then LoadColumns() Else Me.Columns.Insert(Me.CurrentCell.ColumnIndex, rangecol)
+            If RunsOnMono Then LoadColumns() Else Me.Columns.Insert(Me.CurrentCell.ColumnIndex, rangecol)
             With frmLogFrame.UndoBuffer
                 .Guid = objRespCls.Guid
                 .ObjectType = 25

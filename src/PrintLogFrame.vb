@@ -467,7 +467,7 @@ Public Class PrintLogFrame
     ''' made on the paper turned, which gives the page the .NET Framework shows.
     ''' </summary>
     Friend Shared Sub TurnLandscapePreviewPage(ByVal document As Printing.PrintDocument, ByVal e As Printing.QueryPageSettingsEventArgs)
-        If e.PageSettings.Landscape And document.PrintController.IsPreview And Type.GetType("Mono.Runtime") IsNot Nothing Then
+        If e.PageSettings.Landscape And document.PrintController.IsPreview And RunsOnMono Then
             With e.PageSettings
                 .PaperSize = New Printing.PaperSize(.PaperSize.PaperName, .PaperSize.Height, .PaperSize.Width)
                 .Landscape = False

@@ -5,7 +5,7 @@ Public Class RTFcellLogFrame
     Public Overloads Overrides Sub InitializeEditingControl(ByVal rowIndex As Integer, ByVal initialFormattedValue As Object, ByVal dataGridViewCellStyle As DataGridViewCellStyle)
         ' Mono's text-box cell would put its own text box in place of the EditType editor here;
         ' its grid has already set up that editor, so Mono skips the base call.
-        If Type.GetType("Mono.Runtime") Is Nothing Then MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
+        If Not RunsOnMono Then MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
 
         ' The cast relies on EditType returning RTFeditingControlLogFrame.
         Dim ctl As RTFeditingControlLogFrame = CType(Me.DataGridView.EditingControl, RTFeditingControlLogFrame)
@@ -37,7 +37,7 @@ Public Class RTFcellLogFrame
             ctl.BeforeFirstStroke = True
             ' Mono's editor keeps the focus from one cell to the next, so its OnEnter, which takes
             ' the undo's old value, does not come again for this cell's text.
-            If Type.GetType("Mono.Runtime") IsNot Nothing Then frmLogFrame.UndoBuffer.OldValue = ctl.Rtf
+            If RunsOnMono Then frmLogFrame.UndoBuffer.OldValue = ctl.Rtf
         Catch ex As Exception
         End Try
     End Sub

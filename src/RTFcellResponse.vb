@@ -17,7 +17,7 @@ Public Class RTFcellResponse
     Public Overrides Sub InitializeEditingControl(ByVal rowIndex As Integer, ByVal initialFormattedValue As Object, ByVal dataGridViewCellStyle As DataGridViewCellStyle)
         ' Mono's text-box cell would put its own text box in place of the EditType editor here;
         ' its grid has already set up that editor, so Mono skips the base call.
-        If Type.GetType("Mono.Runtime") Is Nothing Then MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
+        If Not RunsOnMono Then MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
 
         ' populate the editing control when required
         Dim ret As RTFeditingControlResponse = CType(Me.DataGridView.EditingControl, RTFeditingControlResponse)

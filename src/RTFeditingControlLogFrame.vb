@@ -30,7 +30,7 @@ Class RTFeditingControlLogFrame
         End Get
         Set(ByVal value As String)
             MyBase.Rtf = value
-            If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso Me.Text.EndsWith(vbLf) Then
+            If RunsOnMono AndAlso Me.Text.EndsWith(vbLf) Then
                 Me.Select(Me.TextLength - 1, 1)
                 Me.SelectedText = ""
             End If

@@ -47,7 +47,7 @@ Public Class RichTextPainter
         Set(ByVal value As String)
             If value Is Nothing Then value = ""
             MyBase.Rtf = value
-            If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso Me.Text.EndsWith(vbLf) Then
+            If RunsOnMono AndAlso Me.Text.EndsWith(vbLf) Then
                 Me.Select(Me.TextLength - 1, 1)
                 Me.SelectedText = ""
             End If
@@ -89,7 +89,7 @@ Public Class RichTextPainter
     ''' </summary>
     Public Shadows Property SelectionBackColor() As Color
         Get
-            If Type.GetType("Mono.Runtime") IsNot Nothing Then Return Me.BackColor
+            If RunsOnMono Then Return Me.BackColor
             Return MyBase.SelectionBackColor
         End Get
         Set(ByVal value As Color)
@@ -181,7 +181,7 @@ Public Class RichTextPainter
         Me.WordWrap = True
         ' Mono's RichTextBox lays out its text only once it has a handle (the .NET Framework's makes
         ' one when positions are asked for).
-        If Type.GetType("Mono.Runtime") IsNot Nothing Then Me.CreateHandle()
+        If RunsOnMono Then Me.CreateHandle()
 
     End Sub
 

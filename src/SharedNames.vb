@@ -47,3 +47,11 @@ Public Class Target
         DateType = TargetGroupProperty.PropertyTypes.DateType
     End Enum
 End Class
+
+''' <summary>
+''' True when the program runs on Mono, whose Windows Forms differ in the places that read this.
+''' Looked up once, as some of those places are painted per character.
+''' </summary>
+Public Module Platform
+    Public ReadOnly RunsOnMono As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing
+End Module

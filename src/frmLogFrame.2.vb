@@ -131,7 +131,7 @@ Partial Public Class frmLogFrame
         Me.tspFormatting.Visible = My.Settings.setTextToolBarVisible
         ' Mono docks an auto-sized ToolStripPanel lower than its rows, hiding the last ones under the
         ' grid (and it orders the rows by TabIndex, not by Location)
-        If Type.GetType("Mono.Runtime") IsNot Nothing Then ToolStripContainer1.TopToolStripPanel.AutoSize = False
+        If RunsOnMono Then ToolStripContainer1.TopToolStripPanel.AutoSize = False
 
         ' Set up details control
         DetailIndToolStripMenuItem.Checked = My.Settings.setShowDetails

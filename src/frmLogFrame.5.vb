@@ -160,7 +160,7 @@ Partial Public Class frmLogFrame
         ' in code neither writes the setting nor reloads the grid.
         UserSelected = True
         ' Mono raises SelectedIndexChanged before DropDownClosed, so there the pick is applied here.
-        If Type.GetType("Mono.Runtime") IsNot Nothing Then cmbShowIndOrMeans_SelectedIndexChanged(sender, e)
+        If RunsOnMono Then cmbShowIndOrMeans_SelectedIndexChanged(sender, e)
     End Sub
 
     Private Sub cmbShowIndOrMeans_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbShowIndOrMeans.SelectedIndexChanged
