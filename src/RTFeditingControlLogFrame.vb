@@ -30,10 +30,7 @@ Class RTFeditingControlLogFrame
         End Get
         Set(ByVal value As String)
             MyBase.Rtf = value
-            If RunsOnMono AndAlso Me.Text.EndsWith(vbLf) Then
-                Me.Select(Me.TextLength - 1, 1)
-                Me.SelectedText = ""
-            End If
+            DropMonoClosingLine(Me)
         End Set
     End Property
 

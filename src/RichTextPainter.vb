@@ -47,10 +47,7 @@ Public Class RichTextPainter
         Set(ByVal value As String)
             If value Is Nothing Then value = ""
             MyBase.Rtf = value
-            If RunsOnMono AndAlso Me.Text.EndsWith(vbLf) Then
-                Me.Select(Me.TextLength - 1, 1)
-                Me.SelectedText = ""
-            End If
+            DropMonoClosingLine(Me)
         End Set
     End Property
 

@@ -54,4 +54,15 @@ End Class
 ''' </summary>
 Public Module Platform
     Public ReadOnly RunsOnMono As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing
+
+    ''' <summary>
+    ''' Mono's RichTextBox reads an RTF's closing \par as one more, empty line and writes it back as
+    ''' one more \par; the line is dropped, as the .NET Framework's RichTextBox drops it.
+    ''' </summary>
+    Public Sub DropMonoClosingLine(ByVal rtb As RichTextBox)
+        If RunsOnMono AndAlso rtb.Text.EndsWith(vbLf) Then
+            rtb.Select(rtb.TextLength - 1, 1)
+            rtb.SelectedText = ""
+        End If
+    End Sub
 End Module
