@@ -587,6 +587,9 @@ Partial Public Class DataGridViewLF
 
         Dim rtfCell As RTFeditingControlLogFrame
         rtfCell = Me.EditingControl
+        ' Mono's grid pushes the editor's value whenever an edit ends; the .NET Framework's grid
+        ' only when the cell was changed.
+        If RunsOnMono AndAlso rtfCell IsNot Nothing AndAlso Not rtfCell.EditingControlValueChanged Then Exit Sub
 
         Dim intCol, intRow, intSect, intHeight As Integer
         intCol = e.ColumnIndex
@@ -2486,8 +2489,8 @@ Partial Public Class DataGridViewLF
 
         If My.Settings.setWarnLinkedObjDelete Then
             boolDelete = DeleteCells_Warning(strColName)
-            ' True means the user chose No, and nothing is changed.
-            If boolDelete Then Exit Sub
+            ' True means the user chose No, and nothing is changed; the gathered rows are let go.
+            If boolDelete Then SelectedGridRows.Clear() : Exit Sub
         End If
 
         Select Case strColName
@@ -2724,10 +2727,10 @@ Partial Public Class DataGridViewLF
 
         For Each selGridRow As GridRow In SelectedGridRows
             selStructCurrent = selGridRow.Struct
-            ' Undo object types 11 to 14 stand for sections 1 to 4.
-            intSection = selStructCurrent.Section + 10
 
             If Not selStructCurrent Is selStructPrevious And Not selStructCurrent Is Nothing Then
+                ' Undo object types 11 to 14 stand for sections 1 to 4.
+                intSection = selStructCurrent.Section + 10
 
                 'Only do stuff if the selected object is different from the previous
                 selStructCleaned = Nothing
@@ -2787,6 +2790,7 @@ Partial Public Class DataGridViewLF
                         Case 4
                             selObject = LogFrame.GetParentOf(DirectCast(selStructCurrent, Activity)).Activities
                     End Select
+                    intIndex = selObject.IndexOf(selStructCurrent)
 
                     With frmLogFrame.UndoBuffer
                         .Guid = selStructCurrent.Guid

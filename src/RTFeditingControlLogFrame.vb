@@ -8,6 +8,7 @@ Class RTFeditingControlLogFrame
 
     Private dataGridViewControl As DataGridView
     Private valueIsChanged As Boolean = False
+    Private strRtfHandedIn As String
     Private rowIndexNum As Integer
     Public BeforeFirstStroke As Boolean
 
@@ -61,6 +62,10 @@ Class RTFeditingControlLogFrame
             If TypeOf value Is [String] Then
                 Me.Rtf = CStr(value)
             End If
+            ' Mono's grid hands the editor the cell's value once more at the end of BeginEdit; the
+            ' .NET Framework's grid ignores what changes while it sets the editor up.
+            strRtfHandedIn = MyBase.Rtf
+            valueIsChanged = False
         End Set
     End Property
 
@@ -90,6 +95,10 @@ Class RTFeditingControlLogFrame
 
     Public Property EditingControlValueChanged() As Boolean Implements IDataGridViewEditingControl.EditingControlValueChanged
         Get
+            ' Mono's RichTextBox raises no TextChanged when a text is formatted, as the .NET
+            ' Framework's does; there a text whose format differs from what the grid handed in
+            ' has changed too. An empty editor's font is no text.
+            If RunsOnMono Then Return valueIsChanged Or (Me.Text <> "" And MyBase.Rtf <> strRtfHandedIn)
             Return Me.valueIsChanged
         End Get
         Set(ByVal value As Boolean)

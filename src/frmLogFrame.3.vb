@@ -667,9 +667,8 @@ Partial Public Class frmLogFrame
             My.Settings.setRepeatPurposes = True
         End If
         RepeatPurposesToolStripMenuItem.Checked = My.Settings.setRepeatPurposes
-        ' Row heights are reset because repeating purposes or outputs changes how much each row
-        ' holds.
-        dgLogFrame.ResetRowHeights()
+        ' The rows are rebuilt, with or without the repeated purposes and outputs, and shown.
+        dgLogFrame.ShowColumns()
     End Sub
 
     Private Sub RepeatOutputsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RepeatOutputsToolStripMenuItem.Click
@@ -679,7 +678,7 @@ Partial Public Class frmLogFrame
             My.Settings.setRepeatOutputs = True
         End If
         RepeatOutputsToolStripMenuItem.Checked = My.Settings.setRepeatOutputs
-        dgLogFrame.ResetRowHeights()
+        dgLogFrame.ShowColumns()
     End Sub
 
     Private Sub PerformanceIndicatorsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ProcessIndicatorsToolStripMenuItem.Click

@@ -220,6 +220,14 @@ Public Class CodesTests
         Assert.Same(objGoal, lf.Goals(0))
         Assert.Equal(1, objGoal.Indicators.Count)
         Assert.Equal(0, frm.UndoList.Count)
+
+        ' The next deletion takes only its own selection, not the rows of the cancelled one.
+        BrareDex.LogFramer.My.MySettings.Default.setWarnLinkedObjDelete = False
+        SelectCell(frm, "StructRTF", lf.Purposes(0))
+        frm.dgLogFrame.SelectionRectangle()
+        frm.dgLogFrame.DeleteCells()
+        Assert.Equal(0, lf.Purposes.Count)
+        Assert.Same(objGoal, lf.Goals(0))
     End Sub
 
     <Fact>

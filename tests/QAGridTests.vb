@@ -2,7 +2,8 @@ Imports BrareDex.LogFramer
 
 ''' <summary>
 ''' Hands-on QA of the log-frame grid: a removal that is undone and redone leaves the grid with as
-''' many rows as its sections hold.
+''' many rows as its sections hold; deleting from the Edit menu, the repeated rows of the Layout
+''' menu, and an editor only entered and left.
 ''' </summary>
 Public Class QAGridTests
 
@@ -53,6 +54,85 @@ Public Class QAGridTests
             frm.HideEmptyCellsToolStripMenuItem.PerformClick()
         End Try
         Assert.Equal(intShown, frm.dgLogFrame.RowCount)
+    End Sub
+
+    Private Shared Function MainFormWithGoals(ByVal ParamArray strGoals As String()) As frmLogFrame
+        Dim frm As frmLogFrame = BrareDex.LogFramer.My.MyProject.Forms.frmLogFrame
+        If Not frm.Visible Then frm.Show()
+        Application.DoEvents()
+        frm.ClearUndo()
+        frm.LogFrame = New LogFrame
+        frm.dgLogFrame.LogFrame = frm.LogFrame
+        For Each strGoal As String In strGoals
+            frm.LogFrame.AddNewStruct(LogFrame.SectionTypes.GoalsSection).SetText(strGoal)
+        Next
+        frm.dgLogFrame.Reload()
+        Return frm
+    End Function
+
+    ''' <summary>
+    ''' Selects the cell of the column in the first row of the goal, or in the goals' empty row.
+    ''' </summary>
+    Private Shared Sub SelectGoalCell(ByVal frm As frmLogFrame, ByVal strColumn As String, ByVal objGoal As Goal)
+        With frm.dgLogFrame
+            For i As Integer = 1 To .Grid.Count - 1
+                If .Grid(i).Struct Is objGoal Then
+                    .CurrentCell = .Item(strColumn, i)
+                    Exit For
+                End If
+            Next
+            .SelectionRectangle()
+        End With
+    End Sub
+
+    <Fact>
+    Public Sub EditDelete_OnTheEmptyRow_ChangesNothing_AndAnUndoneRemovalComesBackAtItsPlace()
+        Dim frm As frmLogFrame = MainFormWithGoals("Health improves", "Schools open", "Roads built")
+        BrareDex.LogFramer.My.MySettings.Default.setWarnLinkedObjDelete = True
+
+        SelectGoalCell(frm, "StructRTF", Nothing)
+        frm.DeleteToolStripMenuItem.PerformClick()
+        Assert.Equal(3, frm.LogFrame.Goals.Count)
+
+        Dim objGoal As Goal = frm.LogFrame.Goals(2)
+        SelectGoalCell(frm, "StructRTF", objGoal)
+        frm.DeleteToolStripMenuItem.PerformClick()
+        Assert.Equal(2, frm.LogFrame.Goals.Count)
+        frm.Undo(0)
+        Assert.Same(objGoal, frm.LogFrame.Goals(2))
+    End Sub
+
+    <Fact>
+    Public Sub RepeatPurposesMenu_ShowsAndHidesTheRepeatedRows()
+        Dim frm As frmLogFrame = MainFormWithGoals("Health improves")
+        frm.LogFrame.AddNewStruct(LogFrame.SectionTypes.PurposesSection).SetText("Clean water")
+        frm.LogFrame.Purposes(0).Outputs.Add(New Output("Wells dug"))
+        frm.dgLogFrame.Reload()
+        Dim intShown As Integer = frm.dgLogFrame.RowCount
+
+        frm.RepeatPurposesToolStripMenuItem.PerformClick()
+        Try
+            Assert.True(BrareDex.LogFramer.My.MySettings.Default.setRepeatPurposes)
+            ' The purpose is repeated above its outputs and above its activities.
+            Assert.Equal(intShown + 2, frm.dgLogFrame.RowCount)
+            Assert.Equal(frm.dgLogFrame.Grid.Count, frm.dgLogFrame.RowCount)
+        Finally
+            frm.RepeatPurposesToolStripMenuItem.PerformClick()
+        End Try
+        Assert.Equal(intShown, frm.dgLogFrame.RowCount)
+    End Sub
+
+    <Fact>
+    Public Sub EditorOfAnEmptyCell_EnteredAndLeft_AddsNoItem()
+        Dim frm As frmLogFrame = MainFormWithGoals("Health improves")
+        Dim objGoal As Goal = frm.LogFrame.Goals(0)
+
+        SelectGoalCell(frm, "AsmRTF", objGoal)
+        frm.dgLogFrame.BeginEdit(False)
+        frm.dgLogFrame.EndEdit()
+        SelectGoalCell(frm, "StructRTF", objGoal)
+        Assert.Equal(0, objGoal.Assumptions.Count)
+        Assert.Equal(0, frm.UndoList.Count)
     End Sub
 
 End Class
