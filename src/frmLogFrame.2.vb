@@ -162,8 +162,9 @@ Partial Public Class frmLogFrame
     End Property
 
     ''' <summary>
-    ''' Returns Nothing when no grid is current. Otherwise it always tries to return a live editing
-    ''' control, opening the current cell for editing when none is open.
+    ''' Returns Nothing when no grid is current, or when the current cell edits with no RTF editor.
+    ''' Otherwise it always tries to return a live editing control, opening the current cell for
+    ''' editing when none is open.
     ''' </summary>
     Private ReadOnly Property CurrentEditingControl() As RTFeditingControlLogFrame
         Get
@@ -180,7 +181,7 @@ Partial Public Class frmLogFrame
 
                     ' Get the proper control.
                     CurrentDataGridView.BeginEdit(False)
-                    ctl = CurrentDataGridView.EditingControl
+                    ctl = TryCast(CurrentDataGridView.EditingControl, RTFeditingControlLogFrame)
 
                     ' Reapply the selection. Mono tells of the selection while it is still being
                     ' set, so the grid is given the whole of it again.

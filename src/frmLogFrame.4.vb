@@ -249,10 +249,6 @@ Partial Public Class frmLogFrame
                 objEditingControl.ChangeFont()
             End If
         Else
-            ' Only the family and size are kept as the default font. Bold, italic, underline and
-            ' strikeout are not stored here.
-            My.Settings.setDefaultFont = New Font(TextFontFamily, TextFontSize, FontStyle.Regular)
-
             ' One painter is shared by every item and disposed when the loop ends.
             Using objRTFPainter As New RichTextPainter()
                 ' Goals and purposes are top level, outputs sit under purposes, and activities sit
@@ -440,6 +436,7 @@ Partial Public Class frmLogFrame
 
         If TextSelected = 0 Then
             Dim objEditingControl As RTFeditingControlLogFrame = CurrentEditingControl
+            If objEditingControl Is Nothing Then Exit Sub
             If Not boolMarker Then
                 objEditingControl.ChangeTextColor(selColor)
             Else
@@ -581,7 +578,7 @@ Partial Public Class frmLogFrame
         objColorPalette.Type = ColorPaletteType.Text
         objColorPalette.ColorPaletteDialog(dropPoint.X, dropPoint.Y)
         ' The palette opens with the current selection's colour preselected.
-        objColorPalette.ColorText = objEditingControl.SelectionColor
+        If objEditingControl IsNot Nothing Then objColorPalette.ColorText = objEditingControl.SelectionColor
         objColorPalette.ShowDialog()
         ' Any result other than OK leaves the text unchanged, with no undo action recorded.
         If objColorPalette.DialogResult = DialogResult.OK Then
@@ -612,7 +609,7 @@ Partial Public Class frmLogFrame
         objColorPalette.Type = ColorPaletteType.TextMarker
         objColorPalette.ColorPaletteDialog(dropPoint.X, dropPoint.Y)
         ' The palette opens with the current selection's highlight colour preselected.
-        objColorPalette.ColorMarker = objEditingControl.SelectionBackColor
+        If objEditingControl IsNot Nothing Then objColorPalette.ColorMarker = objEditingControl.SelectionBackColor
         objColorPalette.ShowDialog()
         If objColorPalette.DialogResult = DialogResult.OK Then
             SetUndoAction(FrmLogframeAction.buttonTextMarker)

@@ -5,7 +5,8 @@ Imports BrareDex.LogFramer
 ''' <summary>
 ''' The undo codes: a change recorded under one holder's name (ucListView*, ListViewPartners,
 ''' DataGridViewResponsesBoolean, DataGridViewLF) is undone by the frmLogFrame handler that tests
-''' another; and DialogWarning, which can stop a deletion in the grid.
+''' another; DialogWarning, which can stop a deletion in the grid; and the text colour and marker
+''' palettes, opened while a response grid is the current grid.
 ''' </summary>
 Public Class CodesTests
 
@@ -193,6 +194,31 @@ Public Class CodesTests
 
         frm.Undo(0)
         Assert.Equal(0, objIndicator.Responses.Count)
+    End Sub
+
+    <Fact>
+    Public Sub TextColourAndMarker_OverABooleanResponseGrid_LeaveItsResponse()
+        Dim frm As frmLogFrame = MainForm()
+        Dim lf As LogFrame = NewLogFrame(frm)
+        Dim objIndicator As Indicator = lf.Goals(0).Indicators(0)
+        objIndicator.ResponseType = 31 'most or least important
+        Dim dgvBoolean As DataGridViewResponsesBoolean = CType(SelectCell(frm, "IndRTF", objIndicator), DetailIndicator).dgvResponses
+        Dim e As New DataGridViewCellValueEventArgs(0, 0)
+        e.Value = True
+        Raise(dgvBoolean, "OnCellValuePushed", e)
+
+        ' The user clicks the response's check box, then picks a colour from each palette.
+        dgvBoolean.CurrentCell = dgvBoolean.Item(0, 0)
+        Raise(dgvBoolean, "OnCellClick", New DataGridViewCellEventArgs(0, 0))
+        For Each btnPalette As ToolStripSplitButton In {frm.buttonTextColor, frm.buttonTextBackGround}
+            Using tmrUser As Timer = UserInWindow(Function(f) TypeOf f Is ucColorPaletteDialog, _
+                                                  Sub(f) CType(f, ucColorPaletteDialog).OnMouseUpPanel(f.Controls.OfType(Of Panel)().First(), EventArgs.Empty))
+                btnPalette.ShowDropDown()
+            End Using
+            btnPalette.HideDropDown()
+        Next
+        Assert.Equal(1, objIndicator.Responses.Count)
+        Assert.True(objIndicator.Responses(0).BooleanResponses(0).Target)
     End Sub
 
     ''' <summary>

@@ -2,7 +2,7 @@ Imports BrareDex.LogFramer
 
 ''' <summary>
 ''' Hands-on QA of the log-frame grid: a removal that is undone and redone leaves the grid with as
-''' many rows as its sections hold.
+''' many rows as its sections hold; text styles chosen on an Edit > Select selection reach its items.
 ''' </summary>
 Public Class QAGridTests
 
@@ -53,6 +53,37 @@ Public Class QAGridTests
             frm.HideEmptyCellsToolStripMenuItem.PerformClick()
         End Try
         Assert.Equal(intShown, frm.dgLogFrame.RowCount)
+    End Sub
+
+    <Fact>
+    Public Sub StylesChosenOnSelectAllAssumptions_ReachEveryAssumption()
+        Dim frm As frmLogFrame = BrareDex.LogFramer.My.MyProject.Forms.frmLogFrame
+        If Not frm.Visible Then frm.Show()
+        Application.DoEvents()
+        frm.LogFrame = New LogFrame
+        frm.dgLogFrame.LogFrame = frm.LogFrame
+        For Each strGoal As String In {"Health improves", "Schools open"}
+            frm.LogFrame.AddNewStruct(LogFrame.SectionTypes.GoalsSection).SetText(strGoal)
+            frm.LogFrame.Goals(frm.LogFrame.Goals.Count - 1).Assumptions.Add(New Assumption("{\rtf1\ansi Rain falls\par}"))
+        Next
+        frm.dgLogFrame.Reload()
+        frm.ButtonSelect(New Font(BrareDex.LogFramer.My.MySettings.Default.setDefaultFont, FontStyle.Regular))
+
+        frm.ToolStripMenuItemSelectAllAssumptions.PerformClick()
+        Try
+            frm.buttonTextBold.PerformClick()
+            frm.buttonTextItalics.PerformClick()
+            frm.buttonTextUnderlined.PerformClick()
+            frm.buttonTextStrikeThrough.PerformClick()
+            For Each objGoal As Goal In frm.LogFrame.Goals
+                For Each strWord As String In {"b", "i", "ul", "strike"}
+                    Assert.Matches("\\" & strWord & "(?![a-z])", objGoal.Assumptions(0).RTF)
+                Next
+            Next
+        Finally
+            frm.TextSelected = 0
+            frm.ButtonSelect(New Font(BrareDex.LogFramer.My.MySettings.Default.setDefaultFont, FontStyle.Regular))
+        End Try
     End Sub
 
 End Class
