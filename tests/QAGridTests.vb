@@ -3,7 +3,7 @@ Imports BrareDex.LogFramer
 ''' <summary>
 ''' Hands-on QA of the log-frame grid: a removal that is undone and redone leaves the grid with as
 ''' many rows as its sections hold; deleting from the Edit menu, the repeated rows of the Layout
-''' menu, and an editor only entered and left.
+''' menu, an editor only entered and left, and text styles chosen on an Edit > Select selection.
 ''' </summary>
 Public Class QAGridTests
 
@@ -133,6 +133,32 @@ Public Class QAGridTests
         SelectGoalCell(frm, "StructRTF", objGoal)
         Assert.Equal(0, objGoal.Assumptions.Count)
         Assert.Equal(0, frm.UndoList.Count)
+    End Sub
+
+    <Fact>
+    Public Sub StylesChosenOnSelectAllAssumptions_ReachEveryAssumption()
+        Dim frm As frmLogFrame = MainFormWithGoals("Health improves", "Schools open")
+        For Each objGoal As Goal In frm.LogFrame.Goals
+            objGoal.Assumptions.Add(New Assumption("{\rtf1\ansi Rain falls\par}"))
+        Next
+        frm.dgLogFrame.Reload()
+        frm.ButtonSelect(New Font(BrareDex.LogFramer.My.MySettings.Default.setDefaultFont, FontStyle.Regular))
+
+        frm.ToolStripMenuItemSelectAllAssumptions.PerformClick()
+        Try
+            frm.buttonTextBold.PerformClick()
+            frm.buttonTextItalics.PerformClick()
+            frm.buttonTextUnderlined.PerformClick()
+            frm.buttonTextStrikeThrough.PerformClick()
+            For Each objGoal As Goal In frm.LogFrame.Goals
+                For Each strWord As String In {"b", "i", "ul", "strike"}
+                    Assert.Matches("\\" & strWord & "(?![a-z])", objGoal.Assumptions(0).RTF)
+                Next
+            Next
+        Finally
+            frm.TextSelected = 0
+            frm.ButtonSelect(New Font(BrareDex.LogFramer.My.MySettings.Default.setDefaultFont, FontStyle.Regular))
+        End Try
     End Sub
 
 End Class
