@@ -239,7 +239,8 @@ Public Class DataGridViewBudgetItems
         ' Shows uncommitted edits for the row under edit instead of the saved values.
         If e.RowIndex = intRowModify Then
             brItem = rowEditByUser
-        Else
+        ElseIf e.RowIndex < Grid.Count Then
+            ' Mono also asks for the row after the items while LoadColumns loads them.
             brItem = Grid(e.RowIndex)
         End If
         If Not brItem Is Nothing Then

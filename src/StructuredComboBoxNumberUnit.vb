@@ -9,7 +9,9 @@ Public Class StructuredComboBoxCellNumberUnit
 
     Public Sub New()
         MyBase.New()
-        value = ""
+        ' Mono's grid shows a cell's own value, where there is one, instead of asking the virtual
+        ' grid for it (CellValueNeeded), so there the unit cells keep none.
+        If Not RunsOnMono Then value = ""
     End Sub
 
     Public Overrides Sub InitializeEditingControl(ByVal rowIndex As Integer, ByVal initialFormattedValue As Object, ByVal dataGridViewCellStyle As DataGridViewCellStyle)
@@ -22,6 +24,15 @@ Public Class StructuredComboBoxCellNumberUnit
             dataGridViewComboBox.ValueMember = "Unit"
         Catch ex As Exception
         End Try
+        ' Mono's cell selects only an item equal to the formatted unit, which no item of this list
+        ' is, and gives the editor its grid only after this (its OnTextChanged needs it); the
+        ' unit's item is selected here, as .NET's cell does through the editor's text.
+        If RunsOnMono Then
+            dataGridViewComboBox.EditingControlDataGridView = DataGridView
+            For Each item As StructuredComboBoxItem In Items
+                If item.Unit = initialFormattedValue Then dataGridViewComboBox.SelectedItem = item : Exit For
+            Next
+        End If
     End Sub
 
     Public Overrides ReadOnly Property EditType() As System.Type
@@ -59,6 +70,8 @@ Public Class StructuredComboBoxCellNumberUnit
         For Each CurrentItem In Items
             If Not CurrentItem.IsHeader Then
                 If CurrentItem.Description = CellData Then UserEntered = True
+                ' Mono's cell parses the chosen description as the value; .NET's gives its unit.
+                If CurrentItem.Description = CellData And RunsOnMono Then Return CurrentItem.Unit
             End If
         Next
 

@@ -180,6 +180,34 @@ Public Class DetailsBTests
     End Sub
 
     <Fact>
+    Public Sub ResourceDetail_BudgetItemUnitChosen_ReachesItem_AndIsUndone()
+        Dim frm As frmLogFrame = MainForm()
+        Dim lf As LogFrame = NewLogFrame(frm, True)
+        Dim objResource As New Resource("Trainer fees")
+        FirstActivity(lf).Resources.Add(objResource)
+        Dim objItem As New BudgetItem("Senior trainer")
+        objItem.Number = 2
+        objItem.NumberUnit = "pieces"
+        objResource.BudgetItems.Add(objItem)
+        Dim dgv As DataGridViewBudgetItems = CType(SelectCell(frm, "IndRTF", objResource), DetailResource).dgvBudgetItems
+
+        ' The user clicks the unit next to the quantity, then its list, and picks "persons".
+        Dim intColumn As Integer = dgv.Columns("NumberUnit").Index
+        dgv.CurrentCell = dgv.Item(intColumn, 0)
+        Raise(dgv, "OnCellClick", New DataGridViewCellEventArgs(intColumn, 0))
+        Dim cmbUnit As ComboBox = CType(dgv.EditingControl, ComboBox)
+        Raise(cmbUnit, "OnEnter", EventArgs.Empty)
+        cmbUnit.SelectedIndex = cmbUnit.FindStringExact("persons")
+        dgv.EndEdit()
+        Raise(dgv, "OnRowValidated", New DataGridViewCellEventArgs(intColumn, 0))
+        Assert.Equal("persons", objItem.NumberUnit)
+        Assert.Equal("persons", dgv.Item(intColumn, 0).FormattedValue)
+
+        frm.Undo(0)
+        Assert.Equal("pieces", objItem.NumberUnit)
+    End Sub
+
+    <Fact>
     Public Sub ResponseClassValuesDialog_ValueEdit_ReachesClass_AndIsUndone()
         Dim frm As frmLogFrame = MainForm()
         NewLogFrame(frm, False)
