@@ -49,4 +49,16 @@ Public Class DetailResource
         End If
 
     End Sub
+
+    ''' <summary>
+    ''' A committed budget item gives the resource the items' total as its budget, as undo and redo
+    ''' of the budget items do, and the log frame grid shows it. A resource without items keeps the
+    ''' budget typed in the grid.
+    ''' </summary>
+    Private Sub dgvBudgetItems_RowValidated(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles dgvBudgetItems.RowValidated
+        If CurrentResource.BudgetItems.Count = 0 Then Exit Sub
+        CurrentResource.BudgetValue = CurrentResource.BudgetItems.TotalBudget.Amount
+        CurrentResource.CellImageBudget = Nothing
+        frmLogFrame.dgLogFrame.RedrawCellImages()
+    End Sub
 End Class

@@ -159,6 +159,7 @@ Public Class DetailsBTests
         Dim objItem As New BudgetItem("Hand pump")
         objItem.Number = 2
         objItem.NumberUnit = "pieces"
+        objItem.UnitCost.Amount = 100
         objResource.BudgetItems.Add(objItem)
 
         Dim detail As DetailResource = SelectCell(frm, "IndRTF", objResource)
@@ -173,6 +174,8 @@ Public Class DetailsBTests
         dgv.Item(intColumn, 0).Value = "5"
         Raise(dgv, "OnRowValidated", New DataGridViewCellEventArgs(intColumn, 0))
         Assert.Equal(5.0!, objItem.Number)
+        ' The resource's budget in the log frame grid is the items' total.
+        Assert.Equal(500.0!, objResource.BudgetValue)
 
         frm.Undo(0)
         Assert.Equal(2.0!, objItem.Number)
