@@ -59,6 +59,6 @@ Public Class DetailResource
         If CurrentResource.BudgetItems.Count = 0 Then Exit Sub
         CurrentResource.BudgetValue = CurrentResource.BudgetItems.TotalBudget.Amount
         CurrentResource.CellImageBudget = Nothing
-        frmLogFrame.dgLogFrame.RedrawCellImages()
+        frmLogFrame.dgLogFrame.Invalidate()
     End Sub
 End Class
