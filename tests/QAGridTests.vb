@@ -9,15 +9,7 @@ Public Class QAGridTests
 
     <Fact>
     Public Sub GoalRemoval_RedoneAfterUndo_LeavesTheGridRowsInLineWithItsSections()
-        Dim frm As frmLogFrame = BrareDex.LogFramer.My.MyProject.Forms.frmLogFrame
-        If Not frm.Visible Then frm.Show()
-        Application.DoEvents()
-        frm.ClearUndo()
-        frm.LogFrame = New LogFrame
-        frm.dgLogFrame.LogFrame = frm.LogFrame
-        frm.LogFrame.AddNewStruct(LogFrame.SectionTypes.GoalsSection).SetText("Health improves")
-        frm.LogFrame.AddNewStruct(LogFrame.SectionTypes.GoalsSection).SetText("Schools open")
-        frm.dgLogFrame.Reload()
+        Dim frm As frmLogFrame = MainFormWithGoals("Health improves", "Schools open")
         Dim objGoal As Goal = frm.LogFrame.Goals(1)
 
         ' The user deletes the second goal; the deletion is recorded as DeleteCells records it.
@@ -35,13 +27,7 @@ Public Class QAGridTests
 
     <Fact>
     Public Sub HideEmptyCellsMenu_ShowsTheRebuiltRowsInTheGrid()
-        Dim frm As frmLogFrame = BrareDex.LogFramer.My.MyProject.Forms.frmLogFrame
-        If Not frm.Visible Then frm.Show()
-        Application.DoEvents()
-        frm.LogFrame = New LogFrame
-        frm.dgLogFrame.LogFrame = frm.LogFrame
-        frm.LogFrame.AddNewStruct(LogFrame.SectionTypes.GoalsSection).SetText("Health improves")
-        frm.dgLogFrame.Reload()
+        Dim frm As frmLogFrame = MainFormWithGoals("Health improves")
         frm.buttonHideNew_Set()
         Dim intShown As Integer = frm.dgLogFrame.RowCount
 
