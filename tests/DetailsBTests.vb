@@ -150,10 +150,10 @@ Public Class DetailsBTests
         Assert.Equal("", objSource.Frequency & "")
     End Sub
 
-    <Fact>
-    Public Sub ResourceDetail_BudgetItemEdit_ReachesItem_AndIsUndone()
-        Dim frm As frmLogFrame = MainForm()
-        Dim lf As LogFrame = NewLogFrame(frm, True)
+    ''' <summary>
+    ''' A resource of the first activity with one budget item: 2 pieces at 100 each.
+    ''' </summary>
+    Private Shared Function ResourceWithOneItem(ByVal lf As LogFrame) As Resource
         Dim objResource As New Resource("Pumps")
         FirstActivity(lf).Resources.Add(objResource)
         Dim objItem As New BudgetItem("Hand pump")
@@ -161,6 +161,14 @@ Public Class DetailsBTests
         objItem.NumberUnit = "pieces"
         objItem.UnitCost.Amount = 100
         objResource.BudgetItems.Add(objItem)
+        Return objResource
+    End Function
+
+    <Fact>
+    Public Sub ResourceDetail_BudgetItemEdit_ReachesItem_AndIsUndone()
+        Dim frm As frmLogFrame = MainForm()
+        Dim objResource As Resource = ResourceWithOneItem(NewLogFrame(frm, True))
+        Dim objItem As BudgetItem = objResource.BudgetItems(0)
 
         Dim detail As DetailResource = SelectCell(frm, "IndRTF", objResource)
         Assert.Equal("DetailResource", detail.Name)
@@ -185,13 +193,8 @@ Public Class DetailsBTests
     <Fact>
     Public Sub ResourceDetail_BudgetItemUnitChosen_ReachesItem_AndIsUndone()
         Dim frm As frmLogFrame = MainForm()
-        Dim lf As LogFrame = NewLogFrame(frm, True)
-        Dim objResource As New Resource("Trainer fees")
-        FirstActivity(lf).Resources.Add(objResource)
-        Dim objItem As New BudgetItem("Senior trainer")
-        objItem.Number = 2
-        objItem.NumberUnit = "pieces"
-        objResource.BudgetItems.Add(objItem)
+        Dim objResource As Resource = ResourceWithOneItem(NewLogFrame(frm, True))
+        Dim objItem As BudgetItem = objResource.BudgetItems(0)
         Dim dgv As DataGridViewBudgetItems = CType(SelectCell(frm, "IndRTF", objResource), DetailResource).dgvBudgetItems
 
         ' The user clicks the unit next to the quantity, then its list, and picks "persons".
