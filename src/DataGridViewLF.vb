@@ -399,13 +399,15 @@ Partial Public Class DataGridViewLF
 
     ''' <summary>
     ''' The reload that follows a committed row: rows that the commit added above the current cell
-    ''' move that cell down with them, so it stays on the row the user went to.
+    ''' move that cell down with them, so it stays on the row the user went to. The row just below
+    ''' the committed one, where Enter goes, is where the commit's new rows begin, so the cell stays
+    ''' there; on the grid's last row, where Enter has no row to go to, it goes to the new last row.
     ''' </summary>
     Sub ReloadAfterCommit(ByVal intRowCommitted As Integer)
         Dim intCount As Integer = Grid.Count
         Dim intCol As Integer = CurrentCell.ColumnIndex, intRow As Integer = CurrentCell.RowIndex
         Reload()
-        If intRow > intRowCommitted Then CurrentCell = Me(intCol, intRow + Grid.Count - intCount)
+        If intRow > intRowCommitted + 1 Or intRow = intCount - 1 Then CurrentCell = Me(intCol, intRow + Grid.Count - intCount)
     End Sub
 
     'Checked: resets the grid to a default state
@@ -461,6 +463,9 @@ Partial Public Class DataGridViewLF
     Protected Overrides Function ProcessDataGridViewKey(ByVal e As System.Windows.Forms.KeyEventArgs) As Boolean
 
         If e.KeyCode = Keys.Enter Then
+            ' Mono's grid keeps the focus while a cell is edited and takes Enter as an input key, so
+            ' the Enter that .NET's editor hands to ProcessDialogKey arrives here; it goes there.
+            If RunsOnMono AndAlso IsCurrentCellInEditMode Then Return ProcessDialogKey(e.KeyData)
             'Send the Enter out with an empty keyval so it won't mess
 
             ProcessEnterKey(Keys.Enter)

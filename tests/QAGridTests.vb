@@ -3,7 +3,8 @@ Imports BrareDex.LogFramer
 ''' <summary>
 ''' Hands-on QA of the log-frame grid: a removal that is undone and redone leaves the grid with as
 ''' many rows as its sections hold; deleting from the Edit menu, the repeated rows of the Layout
-''' menu, an editor only entered and left, and text styles chosen on an Edit > Select selection.
+''' menu, an editor only entered and left, text styles chosen on an Edit > Select selection, and
+''' Enter on the grid's last row.
 ''' </summary>
 Public Class QAGridTests
 
@@ -145,6 +146,29 @@ Public Class QAGridTests
             frm.TextSelected = 0
             frm.ButtonSelect(New Font(BrareDex.LogFramer.My.MySettings.Default.setDefaultFont, FontStyle.Regular))
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub EnterOnTheLastRow_WritesEachActivityTypedThere()
+        Dim frm As frmLogFrame = MainFormWithGoals("Health improves")
+        Dim dgv As DataGridViewLF = frm.dgLogFrame
+        Dim keyDown As Reflection.MethodInfo = GetType(DataGridView).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+
+        ' The user types in the empty activity row, the grid's last, and presses Enter after each
+        ' activity, the last time on the empty row again.
+        dgv.CurrentCell = dgv("StructRTF", dgv.RowCount - 1)
+        For Each strActivity As String In {"Act one", "Act two", ""}
+            dgv.BeginEdit(False)
+            dgv.EditingControl.Text = strActivity
+            keyDown.Invoke(dgv, New Object() {New KeyEventArgs(Keys.Enter)})
+            Application.DoEvents()
+        Next
+
+        Dim objActivities As Activities = frm.LogFrame.Purposes(0).Outputs(0).Activities
+        Assert.Equal(2, objActivities.Count)
+        Assert.Equal("Act one", objActivities(0).Text)
+        Assert.Equal("Act two", objActivities(1).Text)
+        Assert.Equal(dgv.RowCount - 1, dgv.CurrentCell.RowIndex)
     End Sub
 
 End Class
