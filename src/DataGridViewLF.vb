@@ -465,7 +465,7 @@ Partial Public Class DataGridViewLF
         If e.KeyCode = Keys.Enter Then
             ' Mono's grid keeps the focus while a cell is edited and takes Enter as an input key, so
             ' the Enter that .NET's editor hands to ProcessDialogKey arrives here; it goes there.
-            If RunsOnMono AndAlso IsCurrentCellInEditMode Then Return ProcessDialogKey(e.KeyData)
+            If RunsOnMono AndAlso IsCurrentCellInEditMode Then Return ProcessDialogKey(Keys.Enter)
             'Send the Enter out with an empty keyval so it won't mess
 
             ProcessEnterKey(Keys.Enter)
