@@ -65,4 +65,19 @@ Public Module Platform
             rtb.SelectedText = ""
         End If
     End Sub
+
+    ''' <summary>
+    ''' Mono's DataGridViewComboBoxCell selects only an item equal to the formatted unit, which no
+    ''' StructuredComboBoxItem is, and gives the editor its grid only after InitializeEditingControl
+    ''' (its OnTextChanged needs it); the unit cells call this there, so that the unit's item is
+    ''' selected, as .NET's cell does through the editor's text.
+    ''' </summary>
+    Public Sub SelectMonoUnitItem(ByVal cell As DataGridViewComboBoxCell, ByVal initialFormattedValue As Object)
+        If Not RunsOnMono Then Exit Sub
+        Dim dataGridViewComboBox As StructuredComboBoxEditingControl = CType(cell.DataGridView.EditingControl, StructuredComboBoxEditingControl)
+        dataGridViewComboBox.EditingControlDataGridView = cell.DataGridView
+        For Each item As StructuredComboBoxItem In cell.Items
+            If item.Unit = initialFormattedValue Then dataGridViewComboBox.SelectedItem = item : Exit For
+        Next
+    End Sub
 End Module

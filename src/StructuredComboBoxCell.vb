@@ -23,6 +23,7 @@ Public Class StructuredComboBoxCell
             dataGridViewComboBox.ValueMember = "Unit"
         Catch ex As Exception
         End Try
+        SelectMonoUnitItem(Me, initialFormattedValue)
 
     End Sub
 
@@ -68,6 +69,8 @@ Public Class StructuredComboBoxCell
                 ' This is an exact, case-sensitive comparison: "kg" and "Kg" are two different
                 ' units.
                 If CurRec.Description = CellData Then UserEntered = True
+                ' Mono's cell parses the chosen description as the value; .NET's gives its unit.
+                If CurRec.Description = CellData And RunsOnMono Then Return CurRec.Unit
             End If
         Next CurRec
 

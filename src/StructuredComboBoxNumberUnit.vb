@@ -24,15 +24,7 @@ Public Class StructuredComboBoxCellNumberUnit
             dataGridViewComboBox.ValueMember = "Unit"
         Catch ex As Exception
         End Try
-        ' Mono's cell selects only an item equal to the formatted unit, which no item of this list
-        ' is, and gives the editor its grid only after this (its OnTextChanged needs it); the
-        ' unit's item is selected here, as .NET's cell does through the editor's text.
-        If RunsOnMono Then
-            dataGridViewComboBox.EditingControlDataGridView = DataGridView
-            For Each item As StructuredComboBoxItem In Items
-                If item.Unit = initialFormattedValue Then dataGridViewComboBox.SelectedItem = item : Exit For
-            Next
-        End If
+        SelectMonoUnitItem(Me, initialFormattedValue)
     End Sub
 
     Public Overrides ReadOnly Property EditType() As System.Type

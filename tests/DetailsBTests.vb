@@ -3,9 +3,9 @@ Imports System.Reflection
 Imports BrareDex.LogFramer
 
 ''' <summary>
-''' The activity, resource and verification source detail panes, shown by frmLogFrame.ShowDetail
-''' for a selected cell of a small log frame in the main form's default instance, and the two
-''' dialogs that the purpose and indicator panes open.
+''' The activity, resource, verification source and indicator detail panes, shown by
+''' frmLogFrame.ShowDetail for a selected cell of a small log frame in the main form's default
+''' instance, and the two dialogs that the purpose and indicator panes open.
 ''' </summary>
 Public Class DetailsBTests
     Implements IDisposable
@@ -211,6 +211,31 @@ Public Class DetailsBTests
 
         frm.Undo(0)
         Assert.Equal("pieces", objItem.NumberUnit)
+    End Sub
+
+    <Fact>
+    Public Sub IndicatorDetail_ResponseUnitChosen_ReachesResponse_AndIsUndone()
+        Dim frm As frmLogFrame = MainForm()
+        Dim lf As LogFrame = NewLogFrame(frm, False)
+        Dim objIndicator As New Indicator("Income per household")
+        objIndicator.ResponseType = Response.ResponseTypes.NumericFloat
+        objIndicator.Responses.Add(New Response("Monthly income", "", "", "pcs.", 0, ""))
+        objIndicator.Responses.Add(New Response("Savings", "", "", "", 0, ""))
+        lf.Goals(0).Indicators.Add(objIndicator)
+        Dim dgv As DataGridViewResponses = CType(SelectCell(frm, "IndRTF", lf.Goals(0)), DetailIndicator).dgvResponses
+
+        ' The user clicks the unit of "Monthly income", then its list, picks "persons" and leaves.
+        Dim intColumn As Integer = dgv.Columns("Unit").Index
+        dgv.CurrentCell = dgv.Item(intColumn, 0)
+        Raise(dgv, "OnCellClick", New DataGridViewCellEventArgs(intColumn, 0))
+        Dim cmbUnit As ComboBox = CType(dgv.EditingControl, ComboBox)
+        Raise(cmbUnit, "OnEnter", EventArgs.Empty)
+        cmbUnit.SelectedIndex = cmbUnit.FindStringExact("persons")
+        dgv.CurrentCell = dgv.Item(intColumn, 1)
+        Assert.Equal("pers.", objIndicator.Responses(0).Unit)
+
+        frm.Undo(0)
+        Assert.Equal("pcs.", objIndicator.Responses(0).Unit)
     End Sub
 
     <Fact>
