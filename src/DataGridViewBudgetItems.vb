@@ -497,6 +497,15 @@ Public Class DataGridViewBudgetItems
         MyBase.OnUserAddedRow(e)
     End Sub
 
+    ''' <summary>
+    ''' The .NET Framework's grid validates the current row when it loses the focus; Mono's only
+    ''' ends the edit there, so the row with the value it pushed is validated here.
+    ''' </summary>
+    Protected Overrides Sub OnLeave(ByVal e As System.EventArgs)
+        MyBase.OnLeave(e)
+        If RunsOnMono AndAlso CurrentCell IsNot Nothing Then OnRowValidated(New DataGridViewCellEventArgs(CurrentCell.ColumnIndex, CurrentCell.RowIndex))
+    End Sub
+
     Protected Overrides Sub OnCellClick(ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
         MyBase.OnCellClick(e)
         SetUndoBuffer()

@@ -214,6 +214,25 @@ Public Class DetailsBTests
     End Sub
 
     <Fact>
+    Public Sub ResourceDetail_BudgetItemCostTyped_IsKeptWhenTheGridIsLeft()
+        Dim frm As frmLogFrame = MainForm()
+        Dim objResource As Resource = ResourceWithOneItem(NewLogFrame(frm, True))
+        Dim dgv As DataGridViewBudgetItems = CType(SelectCell(frm, "IndRTF", objResource), DetailResource).dgvBudgetItems
+
+        ' The user clicks the cost/unit of the item, types 150 and, with no Tab or Enter, clicks
+        ' the log frame grid.
+        Dim intColumn As Integer = dgv.Columns("UnitCost").Index
+        dgv.CurrentCell = dgv.Item(intColumn, 0)
+        Raise(dgv, "OnCellClick", New DataGridViewCellEventArgs(intColumn, 0))
+        dgv.BeginEdit(False)
+        dgv.EditingControl.Text = "150"
+        Raise(dgv, "OnLeave", EventArgs.Empty)
+        Raise(dgv, "OnValidating", New CancelEventArgs)
+        Assert.Equal(150.0!, objResource.BudgetItems(0).UnitCost.Amount)
+        Assert.Equal(300.0!, objResource.BudgetValue)
+    End Sub
+
+    <Fact>
     Public Sub ResponseClassValuesDialog_ValueEdit_ReachesClass_AndIsUndone()
         Dim frm As frmLogFrame = MainForm()
         NewLogFrame(frm, False)
