@@ -36,4 +36,21 @@ Public Class DataGridViewBaseClass
         If RunsOnMono Then OnRowValidated(e)
     End Sub
 
+    ''' <summary>
+    ''' Mono hides an open cell editor that has the focus while it hands the focus to the control
+    ''' the user went to, and then hands it on no further: keys reach no control. That control gets
+    ''' the focus once the hand-over is done.
+    ''' </summary>
+    Protected Overrides Sub OnLeave(ByVal e As EventArgs)
+        Dim ctlTarget As Control = Nothing
+        If RunsOnMono AndAlso EditingControl IsNot Nothing AndAlso EditingControl.Focused Then
+            ctlTarget = FindForm()
+            Do While TypeOf ctlTarget Is ContainerControl AndAlso CType(ctlTarget, ContainerControl).ActiveControl IsNot Nothing
+                ctlTarget = CType(ctlTarget, ContainerControl).ActiveControl
+            Loop
+        End If
+        MyBase.OnLeave(e)
+        If ctlTarget IsNot Nothing Then ctlTarget.BeginInvoke(New Func(Of Boolean)(AddressOf ctlTarget.Focus))
+    End Sub
+
 End Class

@@ -220,16 +220,18 @@ Public Class DetailsBTests
         Dim dgv As DataGridViewBudgetItems = CType(SelectCell(frm, "IndRTF", objResource), DetailResource).dgvBudgetItems
 
         ' The user clicks the cost/unit of the item, types 150 and, with no Tab or Enter, clicks
-        ' the log frame grid.
+        ' the log frame grid, where the keys go next.
         Dim intColumn As Integer = dgv.Columns("UnitCost").Index
         dgv.CurrentCell = dgv.Item(intColumn, 0)
         Raise(dgv, "OnCellClick", New DataGridViewCellEventArgs(intColumn, 0))
         dgv.BeginEdit(False)
+        dgv.EditingControl.Focus()
         dgv.EditingControl.Text = "150"
-        Raise(dgv, "OnLeave", EventArgs.Empty)
-        Raise(dgv, "OnValidating", New CancelEventArgs)
+        frm.dgLogFrame.Select()
+        Application.DoEvents()
         Assert.Equal(150.0!, objResource.BudgetItems(0).UnitCost.Amount)
         Assert.Equal(300.0!, objResource.BudgetValue)
+        Assert.True(frm.dgLogFrame.Focused)
     End Sub
 
     <Fact>
