@@ -634,12 +634,17 @@ Public Class DataGridViewResponses
     ''' <summary>
     ''' Mono's bound grid adds a response each time its new row is entered and keeps it when the row
     ''' is left unedited, where .NET drops it; here such responses are dropped once the new row is
-    ''' left, and the rows are built again from the responses.
+    ''' left, or once the edit open then has ended, and the rows are built again from the responses.
     ''' </summary>
     Private lstNewResponses As New List(Of Response)
 
     Protected Overrides Sub OnRowValidated(ByVal e As DataGridViewCellEventArgs)
         MyBase.OnRowValidated(e)
+        If lstNewResponses.Count > 0 Then BeginInvoke(New MethodInvoker(AddressOf RemoveUneditedResponses))
+    End Sub
+
+    Protected Overrides Sub OnCellEndEdit(ByVal e As DataGridViewCellEventArgs)
+        MyBase.OnCellEndEdit(e)
         If lstNewResponses.Count > 0 Then BeginInvoke(New MethodInvoker(AddressOf RemoveUneditedResponses))
     End Sub
 

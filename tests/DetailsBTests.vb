@@ -245,14 +245,19 @@ Public Class DetailsBTests
         lf.Goals(0).Indicators.Add(objIndicator)
         Dim dgv As DataGridViewResponses = CType(SelectCell(frm, "IndRTF", lf.Goals(0)), DetailIndicator).dgvResponses
 
-        ' The user clicks the unit of "Monthly income", then its list, picks "persons" and leaves.
+        ' From the new row, the user clicks the unit of "Monthly income", then its list, picks
+        ' "persons" and clicks the log frame grid.
         Dim intColumn As Integer = dgv.Columns("Unit").Index
+        dgv.CurrentCell = dgv.Item(0, dgv.NewRowIndex)
         dgv.CurrentCell = dgv.Item(intColumn, 0)
         Raise(dgv, "OnCellClick", New DataGridViewCellEventArgs(intColumn, 0))
         Dim cmbUnit As ComboBox = CType(dgv.EditingControl, ComboBox)
-        Raise(cmbUnit, "OnEnter", EventArgs.Empty)
+        cmbUnit.Focus()
+        Application.DoEvents()
         cmbUnit.SelectedIndex = cmbUnit.FindStringExact("persons")
-        dgv.CurrentCell = dgv.Item(intColumn, 1)
+        frm.dgLogFrame.Select()
+        Application.DoEvents()
+        Assert.Equal(2, objIndicator.Responses.Count)
         Assert.Equal("pers.", objIndicator.Responses(0).Unit)
 
         frm.Undo(0)
