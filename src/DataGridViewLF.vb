@@ -34,6 +34,10 @@ Partial Public Class DataGridViewLF
     Dim rowScopeCommit As Boolean = True
 
     Public RowModifyIndex As Integer = -1
+    ''' <summary>
+    ''' The row that Enter went to, until the reload after the commit it made.
+    ''' </summary>
+    Private intRowEnter As Integer = -1
 
     ''' <summary>
     ''' OnCellClick uses these to recalculate the height of the row the user left.
@@ -399,15 +403,20 @@ Partial Public Class DataGridViewLF
 
     ''' <summary>
     ''' The reload that follows a committed row: rows that the commit added above the current cell
-    ''' move that cell down with them, so it stays on the row the user went to. The row just below
-    ''' the committed one, where Enter goes, is where the commit's new rows begin, so the cell stays
-    ''' there; on the grid's last row, where Enter has no row to go to, it goes to the new last row.
+    ''' move that cell down with them, so it stays on the row the user went to. Enter goes to the
+    ''' row below the committed one, where the commit's new rows begin, so the cell stays there; on
+    ''' the grid's last row, where Enter has no row to go to, it goes to the new last row.
     ''' </summary>
     Sub ReloadAfterCommit(ByVal intRowCommitted As Integer)
         Dim intCount As Integer = Grid.Count
         Dim intCol As Integer = CurrentCell.ColumnIndex, intRow As Integer = CurrentCell.RowIndex
         Reload()
-        If intRow > intRowCommitted + 1 Or intRow = intCount - 1 Then CurrentCell = Me(intCol, intRow + Grid.Count - intCount)
+        If intRow = intRowEnter Then
+            If intRow = intCount - 1 Then CurrentCell = Me(intCol, Grid.Count - 1)
+        ElseIf intRow > intRowCommitted Then
+            CurrentCell = Me(intCol, intRow + Grid.Count - intCount)
+        End If
+        intRowEnter = -1
     End Sub
 
     'Checked: resets the grid to a default state
@@ -454,6 +463,7 @@ Partial Public Class DataGridViewLF
 
             'Send the Enter out with an empty keyval so it won't mess
             ProcessEnterKey(Keys.Enter)
+            intRowEnter = CurrentCell.RowIndex
 
             Return True
         Else
