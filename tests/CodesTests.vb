@@ -175,20 +175,26 @@ Public Class CodesTests
         Assert.Same(objOrganisation, lf.Partners(0))
     End Sub
 
+    ''' <summary>
+    ''' Asks the indicator for the most or least important, shows its detail pane and has the user
+    ''' tick "Most important" in the new row of its response grid, which is returned.
+    ''' </summary>
+    Private Shared Function BooleanGridWithTickedResponse(ByVal frm As frmLogFrame, ByVal objIndicator As Indicator) As DataGridViewResponsesBoolean
+        objIndicator.ResponseType = 31 'most or least important
+        Dim dgvBoolean As DataGridViewResponsesBoolean = CType(SelectCell(frm, "IndRTF", objIndicator), DetailIndicator).dgvResponses
+        Dim e As New DataGridViewCellValueEventArgs(0, objIndicator.Responses.Count)
+        e.Value = True
+        Raise(dgvBoolean, "OnCellValuePushed", e)
+        Return dgvBoolean
+    End Function
+
     <Fact>
     Public Sub ResponseAddedInBooleanGrid_IsUndoneByUndoResponse()
         Dim frm As frmLogFrame = MainForm()
         Dim lf As LogFrame = NewLogFrame(frm)
         Dim objIndicator As Indicator = lf.Goals(0).Indicators(0)
-        objIndicator.ResponseType = 31 'most or least important
 
-        Dim detail As DetailIndicator = SelectCell(frm, "IndRTF", objIndicator)
-        Dim dgvBoolean As DataGridViewResponsesBoolean = detail.dgvResponses
-
-        ' The user ticks "Most important" in the grid's new row.
-        Dim e As New DataGridViewCellValueEventArgs(0, objIndicator.Responses.Count)
-        e.Value = True
-        Raise(dgvBoolean, "OnCellValuePushed", e)
+        BooleanGridWithTickedResponse(frm, objIndicator)
         Assert.Equal(1, objIndicator.Responses.Count)
         Assert.True(objIndicator.Responses(0).BooleanResponses(0).Target)
 
@@ -201,11 +207,7 @@ Public Class CodesTests
         Dim frm As frmLogFrame = MainForm()
         Dim lf As LogFrame = NewLogFrame(frm)
         Dim objIndicator As Indicator = lf.Goals(0).Indicators(0)
-        objIndicator.ResponseType = 31 'most or least important
-        Dim dgvBoolean As DataGridViewResponsesBoolean = CType(SelectCell(frm, "IndRTF", objIndicator), DetailIndicator).dgvResponses
-        Dim e As New DataGridViewCellValueEventArgs(0, 0)
-        e.Value = True
-        Raise(dgvBoolean, "OnCellValuePushed", e)
+        Dim dgvBoolean As DataGridViewResponsesBoolean = BooleanGridWithTickedResponse(frm, objIndicator)
 
         ' The user clicks the response's check box, then picks a colour from each palette.
         dgvBoolean.CurrentCell = dgvBoolean.Item(0, 0)

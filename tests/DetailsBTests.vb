@@ -151,6 +151,16 @@ Public Class DetailsBTests
     End Sub
 
     ''' <summary>
+    ''' Clicks the cell of the named column in the grid's first row, and gives the column's index.
+    ''' </summary>
+    Private Shared Function ClickFirstRowCell(ByVal dgv As DataGridView, ByVal strColumn As String) As Integer
+        Dim intColumn As Integer = dgv.Columns(strColumn).Index
+        dgv.CurrentCell = dgv.Item(intColumn, 0)
+        Raise(dgv, "OnCellClick", New DataGridViewCellEventArgs(intColumn, 0))
+        Return intColumn
+    End Function
+
+    ''' <summary>
     ''' A resource of the first activity with one budget item: 2 pieces at 100 each.
     ''' </summary>
     Private Shared Function ResourceWithOneItem(ByVal lf As LogFrame) As Resource
@@ -176,9 +186,7 @@ Public Class DetailsBTests
         Assert.Equal(2, dgv.RowCount)
 
         ' The user clicks the quantity of the first item, types 5 and leaves the row.
-        Dim intColumn As Integer = dgv.Columns("NumberField").Index
-        dgv.CurrentCell = dgv.Item(intColumn, 0)
-        Raise(dgv, "OnCellClick", New DataGridViewCellEventArgs(intColumn, 0))
+        Dim intColumn As Integer = ClickFirstRowCell(dgv, "NumberField")
         dgv.Item(intColumn, 0).Value = "5"
         Raise(dgv, "OnRowValidated", New DataGridViewCellEventArgs(intColumn, 0))
         Assert.Equal(5.0!, objItem.Number)
@@ -198,9 +206,7 @@ Public Class DetailsBTests
         Dim dgv As DataGridViewBudgetItems = CType(SelectCell(frm, "IndRTF", objResource), DetailResource).dgvBudgetItems
 
         ' The user clicks the unit next to the quantity, then its list, and picks "persons".
-        Dim intColumn As Integer = dgv.Columns("NumberUnit").Index
-        dgv.CurrentCell = dgv.Item(intColumn, 0)
-        Raise(dgv, "OnCellClick", New DataGridViewCellEventArgs(intColumn, 0))
+        Dim intColumn As Integer = ClickFirstRowCell(dgv, "NumberUnit")
         Dim cmbUnit As ComboBox = CType(dgv.EditingControl, ComboBox)
         Raise(cmbUnit, "OnEnter", EventArgs.Empty)
         cmbUnit.SelectedIndex = cmbUnit.FindStringExact("persons")
@@ -221,9 +227,7 @@ Public Class DetailsBTests
 
         ' The user clicks the cost/unit of the item, types 150 and, with no Tab or Enter, clicks
         ' the log frame grid, where the keys go next.
-        Dim intColumn As Integer = dgv.Columns("UnitCost").Index
-        dgv.CurrentCell = dgv.Item(intColumn, 0)
-        Raise(dgv, "OnCellClick", New DataGridViewCellEventArgs(intColumn, 0))
+        ClickFirstRowCell(dgv, "UnitCost")
         dgv.BeginEdit(False)
         dgv.EditingControl.Focus()
         dgv.EditingControl.Text = "150"
@@ -247,10 +251,8 @@ Public Class DetailsBTests
 
         ' From the new row, the user clicks the unit of "Monthly income", then its list, picks
         ' "persons" and clicks the log frame grid.
-        Dim intColumn As Integer = dgv.Columns("Unit").Index
         dgv.CurrentCell = dgv.Item(0, dgv.NewRowIndex)
-        dgv.CurrentCell = dgv.Item(intColumn, 0)
-        Raise(dgv, "OnCellClick", New DataGridViewCellEventArgs(intColumn, 0))
+        ClickFirstRowCell(dgv, "Unit")
         Dim cmbUnit As ComboBox = CType(dgv.EditingControl, ComboBox)
         cmbUnit.Focus()
         Application.DoEvents()
