@@ -633,8 +633,9 @@ Public Class DataGridViewResponses
 
     ''' <summary>
     ''' Mono's bound grid adds a response each time its new row is entered and keeps it when the row
-    ''' is left unedited, where .NET drops it; here such responses are dropped once the new row is
-    ''' left, or once the edit open then has ended, and the rows are built again from the responses.
+    ''' is left unedited, where .NET drops it; here such responses are dropped once the new row or the
+    ''' grid is left, or once the edit open then has ended, and the rows are built again from the
+    ''' responses.
     ''' </summary>
     Private lstNewResponses As New List(Of Response)
 
@@ -645,6 +646,11 @@ Public Class DataGridViewResponses
 
     Protected Overrides Sub OnCellEndEdit(ByVal e As DataGridViewCellEventArgs)
         MyBase.OnCellEndEdit(e)
+        If lstNewResponses.Count > 0 Then BeginInvoke(New MethodInvoker(AddressOf RemoveUneditedResponses))
+    End Sub
+
+    Protected Overrides Sub OnLeave(ByVal e As EventArgs)
+        MyBase.OnLeave(e)
         If lstNewResponses.Count > 0 Then BeginInvoke(New MethodInvoker(AddressOf RemoveUneditedResponses))
     End Sub
 

@@ -238,15 +238,23 @@ Public Class DetailsBTests
         Assert.True(frm.dgLogFrame.Focused)
     End Sub
 
-    <Fact>
-    Public Sub IndicatorDetail_ResponseUnitChosen_ReachesResponse_AndIsUndone()
-        Dim frm As frmLogFrame = MainForm()
-        Dim lf As LogFrame = NewLogFrame(frm, False)
+    ''' <summary>
+    ''' A "Value(s)" indicator of the first goal with two responses, the first counted in pieces.
+    ''' </summary>
+    Private Shared Function IncomeIndicator(ByVal lf As LogFrame) As Indicator
         Dim objIndicator As New Indicator("Income per household")
         objIndicator.ResponseType = Response.ResponseTypes.NumericFloat
         objIndicator.Responses.Add(New Response("Monthly income", "", "", "pcs.", 0, ""))
         objIndicator.Responses.Add(New Response("Savings", "", "", "", 0, ""))
         lf.Goals(0).Indicators.Add(objIndicator)
+        Return objIndicator
+    End Function
+
+    <Fact>
+    Public Sub IndicatorDetail_ResponseUnitChosen_ReachesResponse_AndIsUndone()
+        Dim frm As frmLogFrame = MainForm()
+        Dim lf As LogFrame = NewLogFrame(frm, False)
+        Dim objIndicator As Indicator = IncomeIndicator(lf)
         Dim dgv As DataGridViewResponses = CType(SelectCell(frm, "IndRTF", lf.Goals(0)), DetailIndicator).dgvResponses
 
         ' From the new row, the user clicks the unit of "Monthly income", then its list, picks
@@ -264,6 +272,22 @@ Public Class DetailsBTests
 
         frm.Undo(0)
         Assert.Equal("pcs.", objIndicator.Responses(0).Unit)
+    End Sub
+
+    <Fact>
+    Public Sub IndicatorDetail_NewResponseRowLeftUnedited_AddsNoResponse()
+        Dim frm As frmLogFrame = MainForm()
+        Dim lf As LogFrame = NewLogFrame(frm, False)
+        Dim objIndicator As Indicator = IncomeIndicator(lf)
+        Dim dgv As DataGridViewResponses = CType(SelectCell(frm, "IndRTF", lf.Goals(0)), DetailIndicator).dgvResponses
+
+        ' After Enter on "Savings" the user is on the new row, and clicks the log frame grid.
+        dgv.Focus()
+        dgv.CurrentCell = dgv.Item(0, dgv.NewRowIndex)
+        Application.DoEvents()
+        frm.dgLogFrame.Select()
+        Application.DoEvents()
+        Assert.Equal(2, objIndicator.Responses.Count)
     End Sub
 
     <Fact>
