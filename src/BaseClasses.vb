@@ -409,7 +409,7 @@ Public Class SimpleNumericTextBox
         ElseIf IsCurrency AndAlso Text.Contains(" ") Then
             ' Once the last space-separated word has three characters, further letters are
             ' suppressed, which stops input after a code such as "10,000 USD".
-            If Text.IndexOf(e.KeyChar) > Text.IndexOf(" ") And _
+            If SelectionStart > Text.IndexOf(" ") And _
                 Char.IsLetter(e.KeyChar) Then
                 'Split the text at the spaces
                 Dim sSplit() As String = Text.Split(CChar(" "))
