@@ -48,12 +48,19 @@ Public Class CheckBoxLF
 
         MyBase.OnEnter(e)
 
-        ' add new value to undolist
-        With frmLogFrame
-            ' For a bound checkbox the two values always differ, so every focus adds an undo
-            ' entry. An unbound one compares whatever the buffer already held.
-            If .UndoBuffer.OldValue <> .UndoBuffer.NewValue Then .AddToUndoList()
-        End With
+    End Sub
+
+    Protected Overrides Sub OnClick(ByVal e As System.EventArgs)
+        MyBase.OnClick(e)
+
+        ' add new value to undolist once the toggle has actually happened (bound checkboxes only)
+        If Me.DataBindings.Count > 0 Then
+            With frmLogFrame
+                .UndoBuffer.OldValue = Not Me.Checked
+                .UndoBuffer.NewValue = Me.Checked
+                If .UndoBuffer.OldValue <> .UndoBuffer.NewValue Then .AddToUndoList()
+            End With
+        End If
 
     End Sub
 End Class
