@@ -203,13 +203,13 @@ Public Class DataGridViewBudgetItems
         For Each item As BudgetItem In Me.BudgetItems
             brItem = New BudgetRow
             brItem.RTF = item.RTF
-            ' Quantity and unit are shown only as a pair. A unit with a zero quantity leaves both
-            ' blank, and SetTotalCost then counts the quantity as 1.
-            If item.NumberUnit <> "" And item.Number > 0 Then
+            ' A quantity or duration is shown with its unit, if any. A zero leaves both blank, and
+            ' SetTotalCost then counts it as 1.
+            If item.Number > 0 Then
                 brItem.NumberField = item.Number.ToString
                 brItem.NumberUnit = item.NumberUnit
             End If
-            If item.DurationUnit <> "" And item.Duration > 0 Then
+            If item.Duration > 0 Then
                 brItem.DurationField = item.Duration.ToString
                 brItem.DurationUnit = item.DurationUnit
             End If
@@ -455,6 +455,7 @@ Public Class DataGridViewBudgetItems
                 End With
                 frmLogFrame.AddToUndoList()
                 Me.BudgetItems.Remove(intSelectRow)
+                Me.Grid.RemoveAt(intSelectRow)
                 Me.Rows.Remove(CurrentRow)
             End If
         End If
@@ -513,7 +514,7 @@ Public Class DataGridViewBudgetItems
         If Not frmLogFrame.TextSelected = 0 Then frmLogFrame.TextSelected = 0
 
         ' Unit combo cells enter edit mode on a single click.
-        If Me.Columns(e.ColumnIndex).CellType Is GetType(StructuredComboBoxCellNumberUnit) Then
+        If e.ColumnIndex >= 0 AndAlso Me.Columns(e.ColumnIndex).CellType Is GetType(StructuredComboBoxCellNumberUnit) Then
             If Not Me.CurrentCell.IsInEditMode Then
                 BeginEdit(False)
             End If
