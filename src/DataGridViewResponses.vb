@@ -264,7 +264,7 @@ Public Class DataGridViewResponses
 
             Dim fillColor As Color
             Dim pKleur As New Pen(SystemColors.ControlDarkDark, 1)
-            Dim pWhite As New Pen(SystemColors.ControlLightLight, 1)
+            Dim pWhite As Pen
             Dim pGray As Pen = pn
 
 
@@ -293,6 +293,11 @@ Public Class DataGridViewResponses
             e.Graphics.DrawLine(pWhite, x1, y1 + 1, x2, y1 + 1)
             e.Graphics.DrawLine(pGray, x1, y2 - 1, x2, y2 - 1)
             e.Graphics.DrawLine(pKleur, x1, y2, x2, y2)
+            b.Dispose()
+            strf.Dispose()
+            pKleur.Dispose()
+            pWhite.Dispose()
+            pGray.Dispose()
 
             e.Handled = True
 
@@ -300,6 +305,8 @@ Public Class DataGridViewResponses
         End If
 
 
+        pn.Dispose()
+        pk.Dispose()
         MyBase.OnCellPainting(e)
     End Sub
 
@@ -321,6 +328,7 @@ Public Class DataGridViewResponses
         Else
             e.Graphics.FillRectangle(SystemBrushes.Highlight, rCell)
         End If
+        b.Dispose()
 
     End Sub
 
@@ -359,6 +367,9 @@ Public Class DataGridViewResponses
 
         e.Graphics.DrawLine(pKleur, x2, y1, x2, y2)
         e.Graphics.DrawLine(pKleur, x1, y2, x2, y2)
+        pn.Dispose()
+        pk.Dispose()
+        pKleur.Dispose()
 
     End Sub
 
@@ -440,6 +451,7 @@ Public Class DataGridViewResponses
     Protected Overrides Sub OnCellDoubleClick(ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
 
         MyBase.OnCellDoubleClick(e)
+        If e.ColumnIndex < 0 Then Exit Sub
 
         ' This fills the buffer with the response's Guid and description before SetRanges adds the
         ' range details.
@@ -528,7 +540,7 @@ Public Class DataGridViewResponses
                 .DropDownStyle = ComboBoxStyle.DropDownList
                 .Items.Add("<")
                 .Items.Add("<=")
-                If rng.OpMin <> "" Then
+                If rng.OpMax <> "" Then
                     .SelectedItem = rng.OpMax
                 End If
             End With
@@ -536,7 +548,7 @@ Public Class DataGridViewResponses
             With .tbMaxValue
                 .Unit = resp.Unit
                 .NrDecimals = resp.NrDecimals
-                If rng.OpMin <> "" Then
+                If rng.OpMax <> "" Then
                     .Text = CStr(rng.MaxValue)
                     .DisplayAsUnit()
                 End If
@@ -546,8 +558,8 @@ Public Class DataGridViewResponses
 
         If rngDialog.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
             With rng
-                ' An empty box leaves both the operator and the value of that bound as they were,
-                ' so clearing a field in the dialog does not remove an existing limit.
+                ' An empty box clears the operator of that bound, so clearing a field in the
+                ' dialog removes an existing limit.
                 If rngDialog.tbMinValue.Text <> "" Then
                     .OpMin = CStr(rngDialog.cmbOpMin.SelectedItem)
                     strValue = rngDialog.tbMinValue.Text
@@ -564,6 +576,8 @@ Public Class DataGridViewResponses
                     If strValue <> "" Then
                         .MinValue = Convert.ToSingle(strValue)
                     End If
+                Else
+                    .OpMin = ""
                 End If
 
                 If rngDialog.tbMaxValue.Text <> "" Then
@@ -579,6 +593,8 @@ Public Class DataGridViewResponses
                     If strValue <> "" Then
                         .MaxValue = Convert.ToSingle(strValue)
                     End If
+                Else
+                    .OpMax = ""
                 End If
 
             End With
@@ -594,9 +610,9 @@ Public Class DataGridViewResponses
     Protected Overrides Sub OnCellClick(ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
         MyBase.OnCellClick(e)
         SetUndoBuffer()
-        ' Clicking the last response marks it as new, so its next validation records an Add of the
-        ' whole response instead of a property change.
-        If e.RowIndex = CurrentIndicator.Responses.Count - 1 Then
+        ' Clicking the row for new responses marks it as new, so its next validation records an
+        ' Add of the whole response instead of a property change.
+        If e.RowIndex = NewRowIndex Then
             boolNewResponse = True
         Else
             boolNewResponse = False
