@@ -144,7 +144,7 @@ Public Class DataGridViewResponsesBoolean
         MyBase.OnCellClick(e)
 
         If ResponseType = ResponseTypes.MostOrLeastImportant Then
-            If intColIndex = 1 Then Exit Sub
+            If intColIndex = 1 OrElse intColIndex < 0 Then Exit Sub
 
             ' In MostOrLeastImportant mode, a click clears the clicked column in every data row;
             ' the last row (the new row) is skipped. Column 1 holds the options text and is left
@@ -170,7 +170,7 @@ Public Class DataGridViewResponsesBoolean
         ' Except for YesOrNoOrPartially, answers in a row are exclusive: every other column in the
         ' row is cleared first.
         If ResponseType <> ResponseTypes.YesOrNoOrPartially Then
-            For intColCounter As Integer = 1 To Me.Columns.Count - 1
+            For intColCounter As Integer = intStart To intEnd
                 Item(intColCounter, intRowIndex).Value = False
             Next
         End If
@@ -277,7 +277,7 @@ Public Class DataGridViewResponsesBoolean
         End With
         If dlgRange.ShowDialog(Me) = DialogResult.OK Then
             With vr
-                ' An empty box leaves that bound and its operator as they were.
+                ' An empty box clears that bound.
                 If dlgRange.tbMinValue.Text <> "" Then
                     .OpMin = dlgRange.cmbOpMin.SelectedItem
                     Dim strMinValue As String = dlgRange.tbMinValue.Text
@@ -287,6 +287,8 @@ Public Class DataGridViewResponsesBoolean
                     ' which is not caught here.
                     If strMinValue.EndsWith(dlgRange.tbMinValue.Unit) Then strMinValue = Trim(strMinValue.Replace(strUnit, ""))
                     .MinValue = Convert.ToSingle(strMinValue)
+                Else
+                    .OpMin = ""
                 End If
 
                 If dlgRange.tbMaxValue.Text <> "" Then
@@ -295,6 +297,8 @@ Public Class DataGridViewResponsesBoolean
                     Dim strUnit As String = dlgRange.tbMaxValue.Unit
                     If strMaxValue.EndsWith(dlgRange.tbMaxValue.Unit) Then strMaxValue = Trim(strMaxValue.Replace(strUnit, ""))
                     .MaxValue = Convert.ToSingle(strMaxValue)
+                Else
+                    .OpMax = ""
                 End If
             End With
 
@@ -357,7 +361,6 @@ Public Class DataGridViewResponsesBoolean
 
             If EditBox.Text <> "" Then
                 Dim strNewText As String = Trim(EditBox.Text)
-                Columns(EditHeaderIndex).HeaderText = strNewText
                 ' The class index is the column index minus the optional label column, e.g. column
                 ' 2 with labels shown maps to class 1.
                 Dim intIndex As Integer = EditHeaderIndex - intLabelCount
@@ -377,6 +380,7 @@ Public Class DataGridViewResponsesBoolean
                 End With
                 frmLogFrame.AddToUndoList()
                 rc.ClassName = strNewText
+                Columns(EditHeaderIndex).HeaderText = strNewText
             Else
                 ' Clearing the text restores the automatic header, e.g. column 2 with labels shown
                 ' gets "Class2". The class name in the model is not changed.
@@ -470,7 +474,7 @@ Public Class DataGridViewResponsesBoolean
         If ShowLabels Then intLabelCount = 1
 
         If CurrentCell.ColumnIndex < intLabelCount Then Exit Sub
-        If CurrentCell.ColumnIndex > intLabelCount + CurrentIndicator.ResponseClasses.Count Then Exit Sub
+        If CurrentCell.ColumnIndex >= intLabelCount + CurrentIndicator.ResponseClasses.Count Then Exit Sub
 
         If CurrentIndicator.ResponseClasses.Count <= 0 Then Exit Sub
 
