@@ -330,7 +330,7 @@ Public Class DataGridViewResponsesScales
 
                     If dlgRange.ShowDialog(Me) = DialogResult.OK Then
                         With objRange
-                            ' An empty box leaves that bound as it was; it does not clear it.
+                            ' An empty box clears that bound.
                             If dlgRange.tbMinValue.Text <> "" Then
                                 .OpMin = dlgRange.cmbOpMin.SelectedItem
                                 Dim strValue As String = dlgRange.tbMinValue.Text
@@ -342,6 +342,8 @@ Public Class DataGridViewResponsesScales
                                     strValue = Trim(strValue.Replace(strUnit, ""))
                                 End If
                                 .MinValue = Convert.ToSingle(strValue)
+                            Else
+                                .OpMin = ""
                             End If
                             If dlgRange.tbMaxValue.Text <> "" Then
                                 .OpMax = dlgRange.cmbOpMax.SelectedItem
@@ -351,12 +353,15 @@ Public Class DataGridViewResponsesScales
                                     strValue = Trim(strValue.Replace(strUnit, ""))
                                 End If
                                 .MaxValue = Convert.ToSingle(strValue)
+                            Else
+                                .OpMax = ""
                             End If
                         End With
                         With frmLogFrame.UndoBuffer
                             .ActionIndex = 1
                             .NewValue = New ValueRange(objRange.OpMin, objRange.MinValue, objRange.OpMax, objRange.MaxValue)
                         End With
+                        frmLogFrame.AddToUndoList()
                     End If
                 End With
         End Select
@@ -405,7 +410,6 @@ Public Class DataGridViewResponsesScales
                 If EditBox.Text <> "" Then
                     Dim strClassName As String = Trim(EditBox.Text)
                     'Perform assignment
-                    Me.Columns(EditHeaderIndex).HeaderText = strClassName
                     intCounter = EditHeaderIndex - intColumnOffset
                     Dim objResponseClass As ResponseClass = CurrentIndicator.ResponseClasses(intCounter)
                     ' The undo entry is filled before the rename so OldValue keeps the previous
@@ -423,6 +427,7 @@ Public Class DataGridViewResponsesScales
                     End With
                     frmLogFrame.AddToUndoList()
                     objResponseClass.ClassName = strClassName
+                    Me.Columns(EditHeaderIndex).HeaderText = strClassName
                 Else
                     'Get index of column
                     intCounter = EditHeaderIndex - intColumnOffset + 1
@@ -532,15 +537,16 @@ Public Class DataGridViewResponsesScales
         If ShowLabels Then
             intColumnOffset = 1
         End If
-        If Me.CurrentCell.ColumnIndex < intColumnOffset Or Me.CurrentCell.ColumnIndex > intColumnOffset + CurrentIndicator.ResponseClasses.Count Then
+        If Me.CurrentCell.ColumnIndex < intColumnOffset Or Me.CurrentCell.ColumnIndex >= intColumnOffset + CurrentIndicator.ResponseClasses.Count Then
             Exit Sub
         End If
         If CurrentIndicator.ResponseClasses.Count > 0 Then
             Dim intClassIndex As Integer = Me.CurrentCell.ColumnIndex - intColumnOffset
             Dim intNewClassIndex As Integer = CurrentIndicator.ResponseClasses.Count + 1
-            ' Only Likert indicators drop the matching IntegerResponse from each response; for
-            ' other types the response lists keep their length.
-            If CurrentIndicator.ResponseType = 34 Then
+            ' Likert, ranking and semantic differential indicators drop the matching
+            ' IntegerResponse from each response; for other types the response lists keep their
+            ' length.
+            If CurrentIndicator.ResponseType = 34 Or CurrentIndicator.ResponseType = 30 Or CurrentIndicator.ResponseType = 32 Then
                 'Remove integer responses from the associated indicators
                 For Each objResp As Response In CurrentIndicator.Responses
                     Dim objIntResp As IntegerResponse = objResp.IntegerResponses(intClassIndex)
@@ -575,7 +581,8 @@ Public Class DataGridViewResponsesScales
                 .Parent = CurrentIndicator
                 .Index = intClassIndex
                 .PropertyName = ""
-                ' Zero for types other than 34, since no per-response entries were recorded.
+                ' Zero for types other than 34, 30 and 32, since no per-response entries were
+                ' recorded.
                 .IncludeNext = intCounter
             End With
             frmLogFrame.AddToUndoList()
@@ -736,13 +743,13 @@ Public Class DataGridViewResponsesScales
                     objOldValue = objIntResp.Target
                     objNewValue = e.Value
                 End If
-                objIntResp.Target = CInt(e.Value)
                 If Me.CurrentCell.ColumnIndex = intColumnOffset And _
                    CurrentIndicator.ResponseType = 33 Then
                     intOldValue = objIntResp.Target
                     intNewValue = CInt(e.Value)
 
                 End If
+                objIntResp.Target = CInt(e.Value)
                 If Not boolNew AndAlso objOldValue IsNot Nothing And objNewValue IsNot Nothing Then
                     frmLogFrame.SetUndoBuffer(guidUndoItem, enumObjType, strItem, 1, objNewValue, objOldValue, Nothing, 0, strPropertyName)
                 End If
