@@ -62,6 +62,7 @@ Public Class DateTimePickerLF
     Protected Overrides Sub OnValidated(ByVal e As System.EventArgs)
 
         MyBase.OnValidated(e)
+        If Me.DataBindings.Count = 0 Then Return
         If Not boolEntered Then Exit Sub
         boolEntered = False
 
