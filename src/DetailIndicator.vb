@@ -446,8 +446,7 @@ Public Class DetailIndicator
     End Sub
 
     Private Sub dgvResponses_RowValidated(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
-        IndicatorBindingSource.ResetItem(Me.Controls.IndexOf(tbMinScore))
-        IndicatorBindingSource.ResetItem(Me.Controls.IndexOf(tbMaxScore))
+        IndicatorBindingSource.ResetItem(0)
     End Sub
     Private Sub ToolStripButtonNewResponse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonNewResponse.Click
         ' Moves the cursor to the new-row placeholder in the same column. With no current cell
@@ -519,6 +518,7 @@ Public Class DetailIndicator
         If dgvResponses.GetType Is GetType(DataGridViewResponsesBoolean) Or dgvResponses.GetType Is GetType(DataGridViewResponsesScales) Then
             Dim dialogClassValues As New DialogResponseClassValues(CurrentIndicator.ResponseClasses)
             dialogClassValues.ShowDialog()
+            dialogClassValues.Dispose()
             dgvResponses.LoadColumns()
         End If
     End Sub
@@ -544,12 +544,13 @@ Public Class DetailIndicator
     Private Sub ToolStripDropDownButtonQuestionType_DropDownOpening(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripDropDownButtonQuestionType.DropDownOpening
         If CurrentIndicator IsNot Nothing Then
             For iCount As Integer = 0 To ToolStripDropDownButtonQuestionType.DropDownItems.Count - 1
-                ' Only menu items carry a check state. The loop resets the top-level entries, then
+                ' Only menu items carry a check state. The loop resets all entries and submenus, then
                 ' the Select checks every entry for the current type. For 20, 21 and 50 that is
                 ' one top-level and one submenu entry.
                 If ToolStripDropDownButtonQuestionType.DropDownItems.Item(iCount).GetType Is GetType(ToolStripMenuItem) Then
                     With DirectCast(ToolStripDropDownButtonQuestionType.DropDownItems.Item(iCount), ToolStripMenuItem)
                         .CheckState = CheckState.Unchecked
+                        UncheckMenuItems(.DropDownItems)
                     End With
                 End If
             Next
@@ -583,6 +584,15 @@ Public Class DetailIndicator
                     ToolStripMenuItemSemanticDifferential.CheckState = CheckState.Checked
             End Select
         End If
+    End Sub
+
+    Private Sub UncheckMenuItems(ByVal items As ToolStripItemCollection)
+        For Each item As ToolStripItem In items
+            If TypeOf item Is ToolStripMenuItem Then
+                DirectCast(item, ToolStripMenuItem).CheckState = CheckState.Unchecked
+                UncheckMenuItems(DirectCast(item, ToolStripMenuItem).DropDownItems)
+            End If
+        Next
     End Sub
 
 End Class
