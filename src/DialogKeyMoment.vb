@@ -130,6 +130,7 @@ Public Class DialogKeyMoment
             CurrentKeyMoment.Relative = False
         End If
 
+        SelectDateSystem()
 
         With frmLogFrame.UndoBuffer
             .Guid = CurrentKeyMoment.Guid
@@ -145,8 +146,6 @@ Public Class DialogKeyMoment
         ' Validated writes StartDate to the key moment only when this flag is set, so only after
         ' the picker has been entered.
         boolHasFocus = True
-
-        SelectDateSystem()
 
     End Sub
 
