@@ -276,6 +276,8 @@ Public Class DialogOrganisation
         ' The window opens maximised, so ClientSize only applies after the user restores it.
         Dim previewDialog As New PrintPreviewDialog With {.ClientSize = New Size(600, 800), .Document = printSpec, .WindowState = FormWindowState.Maximized}
         previewDialog.ShowDialog()
+        previewDialog.Dispose()
+        printSpec.Dispose()
     End Sub
 
 End Class
