@@ -62,8 +62,8 @@ Partial Public Class ListViewTargetGroupProperties
     ''' </summary>
     Public Sub LoadItems()
 
-        ' Reset again for each property that has values; a property without values gets no third
-        ' subitem, so its item has only two columns.
+        ' Reset again for each property that has values; a property without values gets an empty
+        ' third subitem, so every item has three columns.
         Dim strValues As String = ""
         Me.Items.Clear()
         For Each objTargetGroupProperty As TargetGroupProperty In Me.TargetGroupProperties
@@ -81,6 +81,8 @@ Partial Public Class ListViewTargetGroupProperties
                 Next
 
                 objItem.SubItems.Add(strValues)
+            Else
+                objItem.SubItems.Add("")
             End If
 
             Me.Items.Add(objItem)
