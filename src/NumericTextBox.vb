@@ -43,7 +43,7 @@ Public Class NumericTextBox
     Public ReadOnly Property IntValue() As Integer
         Get
             If Text <> "" Then
-                Return Int32.Parse((CDec(Text)))
+                Return CInt(CDec(Text))
             Else
                 Return Nothing
             End If
@@ -147,9 +147,12 @@ Public Class NumericTextBox
 
     Protected Overrides Sub OnTextChanged(ByVal e As System.EventArgs)
         ' Value is updated before base raises TextChanged, so handlers see the new number.
-        ' Unparsable text throws here.
+        ' Unparsable text leaves Value as it was.
         If Text <> "" Then
-            Value = ConvertToSingle(Text)
+            Try
+                Value = ConvertToSingle(Text)
+            Catch ex As FormatException
+            End Try
         End If
         MyBase.OnTextChanged(e)
     End Sub
@@ -202,6 +205,15 @@ Public Class NumericTextBox
             Dim tmpUnit As String = Me.Unit
             If strText.EndsWith(tmpUnit) Then
                 strText = Trim(strText.Replace(tmpUnit, ""))
+            End If
+        End If
+
+        ' remove the percent sign shown by the "P" format and undo its scaling
+        If Me.IsPercentage Then
+            Dim pctSymbol As String = CultureInfo.CurrentCulture.NumberFormat.PercentSymbol
+            If strText.Contains(pctSymbol) Then
+                strText = strText.Replace(pctSymbol, "").Trim()
+                If strText <> "" Then Return Convert.ToSingle(strText) / 100
             End If
         End If
 
