@@ -24,7 +24,7 @@ Public Class ObjectCopy
 
         ' loop thru all properties
         For Each pi As PropertyInfo In properties
-            If pi.CanWrite Then
+            If pi.CanWrite AndAlso pi.GetIndexParameters().Length = 0 Then
                 Dim objValue As Object
                 If pi.PropertyType Is GetType(System.Guid) Then
                     ' Any Guid property whose name contains "guid" in any case gets a fresh
@@ -53,7 +53,7 @@ Public Class ObjectCopy
 
         ' loop thru all fields
         For Each Value As FieldInfo In anyfield
-            objProperty = Value.GetType
+            objProperty = Value.FieldType
             If objProperty.IsClass = True Then
                 ' get underlying collection
                 myList1 = Value.GetValue(selObject)
@@ -62,7 +62,10 @@ Public Class ObjectCopy
                 myList2 = Value.GetValue(NewObject)
 
                 ' get underlying collection count property
-                Dim cntProp As PropertyInfo = myList1.GetType().GetProperty("Count")
+                Dim cntProp As PropertyInfo = Nothing
+                If Not myList1 Is Nothing Then
+                    cntProp = myList1.GetType().GetProperty("Count")
+                End If
                 Dim numElements As Integer
 
                 ' Values without a Count property are not treated as collections and keep
