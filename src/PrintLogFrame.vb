@@ -561,16 +561,10 @@ Public Class PrintLogFrame
 
                 intRowIndex += 1
                 intLastRowY = intLastRowY + selRowHeight
-                ' Cleared after every printed row, so the job ends once the loop runs out of rows.
-                ' It is set again when a row does not fit.
-                e.HasMorePages = False
+                ' Cleared after every printed row unless text was carried over, so the job ends once
+                ' the loop runs out of rows and leftovers. It is set again when a row does not fit.
+                e.HasMorePages = RestHeightOfClippedStruct > 0 Or RestHeightOfClippedIndicator > 0 Or RestHeightOfClippedResource > 0 Or RestHeightOfClippedVerificationSource > 0 Or RestHeightOfClippedAssumption > 0
             Else
-                If Not My.Settings.setHideEmptyCells Then
-                    If ClippedStruct Is Nothing And ClippedIndicator Is Nothing And ClippedVerificationSource Is Nothing And ClippedAssumption Is Nothing Then
-                        intRowIndex += 1
-                    End If
-                End If
-
                 ' Resetting the offset makes the next page start at the top margin, where the
                 ' leftovers are drawn before any row.
                 intLastRowY = 0
@@ -1054,6 +1048,9 @@ Public Class PrintLogFrame
         Else
             ' In budget rows this column shows RscBudget at RscBudgetHeight.
             PrintPage_PrintRTF(selGridRow.RowType, selGridRow.RscBudget, selGridRow.RscBudgetHeight, intRowHeight, intWidth, intX, intY, selGridRow.RscBudget, graphics, boolRepeat, boolSection)
+            BeginHeight = 0
+            RestHeight = 0
+            LastCharacter = 0
         End If
     End Sub
 
@@ -1237,6 +1234,9 @@ Public Class PrintLogFrame
 
         'paint number
         graphics.DrawString(strValue, objFont.Font, b, rCell, objStringFormat)
+        objFont.Font.Dispose()
+        b.Dispose()
+        objStringFormat.Dispose()
     End Sub
 
     ''' <summary>
@@ -1254,6 +1254,7 @@ Public Class PrintLogFrame
             rSelCell = New Rectangle(intX, intY, intColWidth, intRowHeight)
             Dim myBrush As New LinearGradientBrush(rSelCell, Color.LightGray, Color.Gray, LinearGradientMode.Vertical)
             graphics.FillRectangle(myBrush, rSelCell)
+            myBrush.Dispose()
             graphics.DrawRectangle(penBlack2, rSelCell)
         ElseIf intRowType = GridRow.enuRowType.rowRepeatIndicator Or intRowType = GridRow.enuRowType.rowRepeatBudget Then
             rSelCell = New Rectangle(intX, intY, intColWidth, intRowHeight)
@@ -1387,7 +1388,7 @@ Public Class PrintLogFrame
         If selGridRow.RowType = GridRow.enuRowType.rowRepeatIndicator _
             Or selGridRow.RowType = GridRow.enuRowType.rowRepeatBudget Then
 
-            rRow.Width = TotalWidth - DataGridView.DefaultCellStyle.Padding.Vertical
+            rRow.Width = TotalWidth - DataGridView.DefaultCellStyle.Padding.Horizontal
             rRow.Height = NewCellHeight()
 
             intRowHeight = RichTextPainter.GetHeight(rRow, selGridRow.StructRTF, False)
