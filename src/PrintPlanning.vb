@@ -660,6 +660,7 @@ Public Class PrintPlanning
                 ' draws them with.
                 Dim fntKeyMoment As New Font(My.Settings.setDefaultFontUI.FontFamily, My.Settings.setDefaultFontUI.SizeInPoints - 2)
                 intHeight = graphics.MeasureString(selRow.Text, fntKeyMoment, StructTextWidth).Height
+                fntKeyMoment.Dispose()
             End If
         End If
 
@@ -723,6 +724,8 @@ Public Class PrintPlanning
         If intX1 <= PlanningP1 And intX2 >= PlanningX1 Then
             If intX1 - PlanningX1 < 0 Then
                 intX1 = 0
+            Else
+                intX1 = intX1 - PlanningX1
             End If
             If intX2 > PlanningP1 Then
                 intWidth = PlanningWidth - intX1
@@ -744,7 +747,7 @@ Public Class PrintPlanning
             If intX1 >= PlanningX1 And intX1 <= PlanningP1 Then
                 intX1 = intX1 - intPlanningX1
                 intX1 = intX1 + PlanningX
-                graphics.DrawLine(New Pen(SystemColors.ControlDark, 1), intX1, intY1, intX1, intY1 + intHeight)
+                graphics.DrawLine(penline, intX1, intY1, intX1, intY1 + intHeight)
             End If
 
             If PeriodView = 2 Then
@@ -795,6 +798,9 @@ Public Class PrintPlanning
 
             End If
         Next
+
+        SGr.Dispose()
+        penline.Dispose()
     End Sub
 
     ''' <summary>
@@ -836,6 +842,10 @@ Public Class PrintPlanning
 
         'Text
         graphics.DrawString(strValue, fntText, brText, r, sfText)
+
+        fntText.Dispose()
+        brText.Dispose()
+        sfText.Dispose()
 
     End Sub
 
