@@ -15,8 +15,9 @@ Public Class RTFcellLogFrame
         Try
             ctl.Rtf = CType(Me.Value, String)
 
-            ' Any literal "{" in the text also triggers this reset and clears the editor content.
-            If ctl.Text.Contains("{") Then
+            ' Text that holds RTF markup ("{\rtf"), or is a placeholder such as "{goal}", is cleared,
+            ' so typing replaces it. Other text with braces is kept.
+            If ctl.Text.Contains("{\rtf") Or (ctl.Text.StartsWith("{") And ctl.Text.EndsWith("}")) Then
                 'something strange happens and we get values of rtf as part of text value - reset
                 ctl.Rtf = ""
             End If
