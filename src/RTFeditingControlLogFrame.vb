@@ -206,7 +206,7 @@ Class RTFeditingControlLogFrame
                 Return True
                 ' Handle the text box response, then increase the size of the box and bubble up
             Case Keys.Delete, Keys.Back
-                DecreaseRowHeight()
+                Me.BeginInvoke(New MethodInvoker(AddressOf DecreaseRowHeight))
                 ' ActionIndex 0 marks the pending undo entry as a text edit. The checkbox uses 1.
                 frmLogFrame.UndoBuffer.ActionIndex = 0 ' If the row got smaller, then the user deleted text.
 
@@ -214,7 +214,7 @@ Class RTFeditingControlLogFrame
             ' keys fall through to the default False, so the grid decides whether they reach the
             ' control.
             Case Keys.OemPeriod, Keys.D1, Keys.D3, Keys.D4, Keys.D5, Keys.D8, Keys.OemSemicolon, Keys.Q, Keys.Oemtilde
-                IncreaseRowHeight()
+                Me.BeginInvoke(New MethodInvoker(AddressOf IncreaseRowHeight))
                 frmLogFrame.UndoBuffer.ActionIndex = 0
                 Return True
 
@@ -222,7 +222,7 @@ Class RTFeditingControlLogFrame
             Case Keys.ShiftKey, Keys.ControlKey
                 Return False
             Case Else
-                IncreaseRowHeight()
+                Me.BeginInvoke(New MethodInvoker(AddressOf IncreaseRowHeight))
                 frmLogFrame.UndoBuffer.ActionIndex = 0
         End Select
 
@@ -372,6 +372,7 @@ Class RTFeditingControlLogFrame
         Dim intLength As Integer = EditTextLength
         Dim intEnd As Integer = intStart + intLength
         Dim styleCurr As FontStyle
+        Dim sngCharSize As Single
         ' Each character is selected and changed on its own, because its raised or lowered offset
         ' affects the size used.
         For i As Integer = intStart To intEnd - 1
@@ -383,12 +384,13 @@ Class RTFeditingControlLogFrame
                 'If Font.unit = "pt" then might state font.size=0. The use of sizeinpoints captures it where it is 0.
                 'When multiple font sizes are selected the size is -1
                 If intSize > 0 Then
+                    sngCharSize = intSize
                     If .SelectionCharOffset <> 0 Then
-                        intSize = CSng(intSize * 0.6)
+                        sngCharSize = CSng(intSize * 0.6)
                     End If
                 Else
                     ' A size of zero or less falls back to the character's own size.
-                    intSize = .SelectionFont.SizeInPoints
+                    sngCharSize = .SelectionFont.SizeInPoints
                 End If
                 If blnBold = True Then
                     styleCurr = styleCurr Or FontStyle.Bold
@@ -406,11 +408,11 @@ Class RTFeditingControlLogFrame
                 ' If that also fails, the selection is restored and the method exits. Characters
                 ' already changed stay changed and no undo value is recorded.
                 Try
-                    .SelectionFont = New System.Drawing.Font(strFamilyName, intSize, styleCurr, GraphicsUnit.Point)
+                    .SelectionFont = New System.Drawing.Font(strFamilyName, sngCharSize, styleCurr, GraphicsUnit.Point)
                 Catch ex As ArgumentException
                     Try
                         'if bold, italic, underline or strikethrough is requested but unavailable in the chosen font, then use the current font style
-                        .SelectionFont = New System.Drawing.Font(strFamilyName, intSize, .SelectionFont.Style, GraphicsUnit.Point)
+                        .SelectionFont = New System.Drawing.Font(strFamilyName, sngCharSize, .SelectionFont.Style, GraphicsUnit.Point)
                     Catch exDisplay As ArgumentException
                         MsgBox("This font does not support the style (bold, italic, underline or strikethrough) you requested." & vbLf & vbLf & "Please choose another font from the list.")
                         .Select(intStart, intLength)
