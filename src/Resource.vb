@@ -28,9 +28,10 @@ Public Class Resource
     End Property
     Public ReadOnly Property Text() As String
         Get
-            Dim selText As New RichTextPainter
-            selText.Rtf = RTF
-            Return selText.Text
+            Using selText As New RichTextPainter
+                selText.Rtf = RTF
+                Return selText.Text
+            End Using
         End Get
     End Property
     Public Sub SetText(ByVal strText As String)
@@ -73,7 +74,9 @@ Public Class Resource
                 selText.SelectAll()
                 ' The whole text gets the default UI font, so the budget cell matches the rest of
                 ' the grid.
-                selText.SelectionFont = New Font(My.Settings.setDefaultFontUI, FontStyle.Regular)
+                Using fntDefault As New Font(My.Settings.setDefaultFontUI, FontStyle.Regular)
+                    selText.SelectionFont = fntDefault
+                End Using
                 Budget = selText.Rtf
             End Using
         End Set
