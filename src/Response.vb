@@ -301,7 +301,7 @@ Public Class Responses
         MyBase.OnInsertComplete(index, value)
         Dim selResponse As Response = CType(value, Response)
         If DefaultUnit <> Nothing And selResponse.Unit = "" Then selResponse.Unit = DefaultUnit
-        If ValueName <> Nothing And selResponse.ValueName = "" Then selResponse.ValueName = ValueName
+        If ValueName <> Nothing And selResponse.ValueName = "x" Then selResponse.ValueName = ValueName
     End Sub
 #End Region
 
