@@ -270,6 +270,7 @@ Public Class RichTextPainter
 
         'Paint the text
         PaintText(grafx)
+        grafx.Dispose()
 
         Return drawing
 
@@ -384,6 +385,7 @@ Public Class RichTextPainter
                     If strText <> " " Then tmpSize.Width = tmpSize.Width - dW
 
                     graph.FillRectangle(ElBrush, New RectangleF(ptTL, tmpSize))
+                    ElBrush.Dispose()
 
                 End If
 
@@ -398,6 +400,7 @@ Public Class RichTextPainter
                     ' The last character actually drawn; the next page should start after it.
                     LastCharacter = intIndex - 1
                     AllTextPainted = False
+                    objFormatBrush.Dispose()
                     Exit Sub
 
                 End If
@@ -406,6 +409,7 @@ Public Class RichTextPainter
                 objFormatFontStyle = FontStyle.Regular
                 pntFormatLocation = Nothing
                 intLastLine = intCurrentLine
+                objFormatBrush.Dispose()
             Next
 
             AllTextPainted = True
@@ -427,6 +431,7 @@ Public Class RichTextPainter
             objFormat.LineAlignment = StringAlignment.Near
             Dim fntUsed As New Font(My.Settings.setDefaultFontUI.Name, My.Settings.setDefaultFontUI.Size, FontStyle.Bold)
             graph.DrawString(Me.Text, fntUsed, objFormatBrush, rFloat, objFormat)
+            fntUsed.Dispose()
 
             AllTextPainted = True
 
@@ -447,7 +452,7 @@ Public Class RichTextPainter
         lastpoint = Me.GetFirstCharIndexFromLine(linenumber + 1) - 1
         ' GetFirstCharIndexFromLine returns -1 past the last line, so the scan then runs to the
         ' end of the text.
-        If lastpoint <= 0 Then
+        If lastpoint < 0 Then
             lastpoint = Me.TextLength
         End If
         For i As Integer = startingpoint To lastpoint
@@ -523,6 +528,7 @@ Public Class RichTextPainter
 
             tmpGraphic = Me.CreateGraphics()
             tmpSize = tmpGraphic.MeasureString(Me.SelectedText, Me.SelectionFont)
+            tmpGraphic.Dispose()
 
             ' Distance from the first character to the end of text, plus the tallest font on the
             ' last line, plus 8: StartY 1, EndY 31 and a font height of 15.3 give 45 + 8 = 53.
@@ -562,9 +568,11 @@ Public Class RichTextPainter
                     ' e.g. 10pt becomes 6pt.
                     fltFontsize = fltFontsize * 0.6
                 End If
-            Else
+            ElseIf Me.SelectionFont IsNot Nothing Then
                 'No font size selected: use current font size
                 fltFontsize = Me.SelectionFont.SizeInPoints
+            Else
+                fltFontsize = Me.Font.SizeInPoints
             End If
 
             If boolBold Then FntStyle = FontStyle.Bold
@@ -580,7 +588,7 @@ Public Class RichTextPainter
                 Try
                     ' First fallback keeps the existing style with the new name and size. If that
                     ' also fails, the user is told and the RTF is returned unchanged.
-                    Me.SelectionFont = New Font(strFontName, fltFontsize, Me.SelectionFont.Style, GraphicsUnit.Point)
+                    Me.SelectionFont = New Font(strFontName, fltFontsize, If(Me.SelectionFont IsNot Nothing, Me.SelectionFont.Style, Me.Font.Style), GraphicsUnit.Point)
                 Catch ExceptionB As ArgumentException
                     MsgBox("This font does not support the style (bold, italic, underline or strikethrough) you requested." & vbLf & vbLf & "Please choose another font from the list.")
 
