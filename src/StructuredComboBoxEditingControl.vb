@@ -113,9 +113,10 @@ Public Class StructuredComboBoxEditingControl
         MyBase.OnEnter(e)
 
         With frmLogFrame.UndoBuffer
-            ' When focus arrives, the unit shown becomes the undo old value. SelectedItem must be
-            ' a StructuredComboBoxItem at this point.
-            .OldValue = CType(SelectedItem, StructuredComboBoxItem).Unit
+            ' When focus arrives, the unit shown becomes the undo old value. If no item is
+            ' selected, the old value is Nothing.
+            Dim selItem As StructuredComboBoxItem = TryCast(SelectedItem, StructuredComboBoxItem)
+            If selItem IsNot Nothing Then .OldValue = selItem.Unit Else .OldValue = Nothing
             .IsRtf = False
         End With
 
@@ -149,6 +150,8 @@ Public Class StructuredComboBoxEditingControl
             End If
 
             e.ItemHeight = height
+            font1.Dispose()
+            font2.Dispose()
         End If
         MyBase.OnMeasureItem(e)
     End Sub
@@ -190,6 +193,8 @@ Public Class StructuredComboBoxEditingControl
                     ' Draw the details
                     myGraphicsComboBox.DrawString(s, font2, System.Drawing.Brushes.Black, e.Bounds.X, e.Bounds.Y)
                 End If
+                font1.Dispose()
+                font2.Dispose()
 
             End If
         End If
@@ -231,6 +236,9 @@ Public Class StructuredComboBoxEditingControl
                 maxwidth = nthItemWidth
             End If
         Next
+        myGraphicsComboBox.Dispose()
+        fontNormal.Dispose()
+        fontBold.Dispose()
         ' Set the new maximum width
         DropDownWidth = maxwidth
     End Sub
