@@ -45,6 +45,7 @@ Partial Public Class frmLogFrame
             ' item is selected.
             .SelectedItem = TextFontFamily
         End With
+        fFamilies.Dispose()
 
         With cmbFontSize
             ' DropDown lets the user type sizes that are not listed: 8 to 12, 14 to 28 in steps of
