@@ -91,7 +91,7 @@ Partial Public Class frmLogFrame
                 End If
             End If
         Else
-            CancelIfNotSaved = True
+            CancelIfNotSaved = False
         End If
     End Function
 
@@ -126,7 +126,13 @@ Partial Public Class frmLogFrame
 
             Dim xmlnew As XmlSerializer = New XmlSerializer(GetType(LogFrame))
             Dim fs As New IO.FileStream(strDocPath, IO.FileMode.Open)
-            LogFrame = CType(xmlnew.Deserialize(fs), LogFrame)
+            Try
+                LogFrame = CType(xmlnew.Deserialize(fs), LogFrame)
+            Catch ex As InvalidOperationException
+                fs.Close()
+                MsgBox("Could not open LogFrame", , "Error while opening")
+                Return
+            End Try
 
             dirFile = My.Computer.FileSystem.GetDirectoryInfo(strDocPath)
             strDocName = dirFile.Name
@@ -177,8 +183,11 @@ Partial Public Class frmLogFrame
             Dim xmlnew As New XmlSerializer(GetType(LogFrame))
             ' FileMode.Create overwrites an existing file of the same name.
             Dim fs As New IO.FileStream(strDocPath, IO.FileMode.Create, IO.FileAccess.Write)
-            xmlnew.Serialize(fs, LogFrame)
-            fs.Close()
+            Try
+                xmlnew.Serialize(fs, LogFrame)
+            Finally
+                fs.Close()
+            End Try
             fs.Dispose()
             fs = Nothing
             xmlnew = Nothing
