@@ -257,6 +257,7 @@ Partial Public Class frmLogFrame
     Private Sub buttonPlanning_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles buttonPlanning.Click
         Dim dlgPlanning As New DialogPlanning
         dlgPlanning.ShowDialog()
+        dlgPlanning.Dispose()
     End Sub
 
 #End Region
@@ -427,6 +428,7 @@ Partial Public Class frmLogFrame
         With Me.SplitContainerLogFrame
             If Me.CurrentDetail IsNot Nothing Then
                 .Panel2.Controls.Remove(CurrentDetail)
+                If CurrentDetail IsNot NewDetail Then CurrentDetail.Dispose()
             End If
             If NewDetail IsNot Nothing Then
                 .Panel2.Controls.Add(NewDetail)
@@ -617,6 +619,7 @@ Partial Public Class frmLogFrame
             'show the dialog
             .ShowDialog()
         End With
+        PPD.Dispose()
         If DidLarge Then
             dgLogFrame.CurrentCell = dgLogFrame(1, 1)
             Me.HideEmptyCells()
@@ -668,6 +671,7 @@ Partial Public Class frmLogFrame
         PPD.Document = PD
         PPD.WindowState = FormWindowState.Maximized
         PPD.ShowDialog()
+        PPD.Dispose()
     End Sub
 
     Private Sub PrintTargetGroups(ByVal strTargetGroupName As String)
@@ -738,6 +742,7 @@ Partial Public Class frmLogFrame
         PPD.Document = PD
         PPD.WindowState = FormWindowState.Maximized
         PPD.ShowDialog()
+        PPD.Dispose()
     End Sub
     Private Sub PrintIndicators(ByVal intPrintLevel As Integer, ByVal strTargetGroupName As String)
         'create document to print
@@ -775,6 +780,7 @@ Partial Public Class frmLogFrame
         PPD.Document = PD
         PPD.WindowState = FormWindowState.Maximized
         PPD.ShowDialog()
+        PPD.Dispose()
     End Sub
 
     Private Sub PrintPMF(ByVal intPrintLevel As Integer)
