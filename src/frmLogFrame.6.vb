@@ -16,6 +16,8 @@ Partial Public Class frmLogFrame
       .WindowState = System.Windows.Forms.FormWindowState.Maximized
       .ShowDialog()
     End With
+    objPrintPreviewDialog.Dispose()
+    theDoc.Dispose()
   End Sub
 
   Private Sub PrintRiskRegister()
@@ -46,6 +48,7 @@ Partial Public Class frmLogFrame
       .WindowState = System.Windows.Forms.FormWindowState.Maximized
       .ShowDialog()
     End With
+    objPrintPreviewDialog.Dispose()
   End Sub
 
   Private Sub PrintPlanning(ByVal intPlanningElements As Integer, ByVal intPeriodView As Integer, ByVal datPeriodFrom As Date, ByVal datPeriodUntil As Date, ByVal objOutputGuid As System.Guid)
@@ -91,6 +94,7 @@ Partial Public Class frmLogFrame
       .WindowState = System.Windows.Forms.FormWindowState.Maximized
       .ShowDialog()
     End With
+    objPrintPreviewDialog.Dispose()
   End Sub
   Private Sub PageLayoutToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PageLayoutToolStripMenuItem.Click
     Dim PageSetupDialog1 As New PageSetupDialog
