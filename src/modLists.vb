@@ -30,6 +30,7 @@ Module modLists
                 ' MeasureUnitsUser.
                 Dim myUnit As New StructuredComboBoxItem
                 myUnit = unit
+                myUnit.WhiteSpace = False
                 MeasureUnits.Add(myUnit)
             Next
             ' Closes the user group the same way the last item of each fixed group does.
