@@ -271,9 +271,12 @@ Partial Public Class ucColorPaletteDialog
     Private Sub buttonMoreColors_Click(ByVal sender As Object, ByVal e As EventArgs)
         Dim f As New ColorDialog
         f.FullOpen = True
-        f.ShowDialog()
-        Me.selectedColor = f.Color
-        Me.DialogResult = DialogResult.OK
+        If f.ShowDialog() = DialogResult.OK Then
+            Me.selectedColor = f.Color
+            Me.DialogResult = DialogResult.OK
+        Else
+            Me.DialogResult = DialogResult.Cancel
+        End If
         f.Dispose()
         Me.Close()
     End Sub
@@ -357,6 +360,12 @@ Partial Public Class ucColorPaletteDialog
         formG.DrawRectangle(penShadow, ptShadow.X, ptShadow.Y, wShadow, hShadow)
         formG.DrawRectangle(penLight, ptLight.X, ptLight.Y, wLight, hLight)
         formG.DrawRectangle(penBorder, ptPanel.X, ptPanel.Y, pWidth, pHeight)
+
+        penBorder.Dispose()
+        penShadow.Dispose()
+        penLight.Dispose()
+        formG.Dispose()
+        g.Dispose()
 
     End Sub
 
