@@ -199,6 +199,22 @@ Public Class DetailsBTests
     End Sub
 
     <Fact>
+    Public Sub ResourceDetail_BudgetItemWithoutUnit_KeepsItsQuantityWhenEdited()
+        Dim frm As frmLogFrame = MainForm()
+        Dim objResource As Resource = ResourceWithOneItem(NewLogFrame(frm, True))
+        Dim objItem As BudgetItem = objResource.BudgetItems(0)
+        objItem.NumberUnit = ""
+        Dim dgv As DataGridViewBudgetItems = CType(SelectCell(frm, "IndRTF", objResource), DetailResource).dgvBudgetItems
+
+        ' The user changes the cost/unit of the 2 hand pumps, whose quantity has no unit, to 150.
+        Dim intColumn As Integer = ClickFirstRowCell(dgv, "UnitCost")
+        dgv.Item(intColumn, 0).Value = "150"
+        Raise(dgv, "OnRowValidated", New DataGridViewCellEventArgs(intColumn, 0))
+        Assert.Equal(2.0!, objItem.Number)
+        Assert.Equal(300.0!, objResource.BudgetValue)
+    End Sub
+
+    <Fact>
     Public Sub ResourceDetail_BudgetItemUnitChosen_ReachesItem_AndIsUndone()
         Dim frm As frmLogFrame = MainForm()
         Dim objResource As Resource = ResourceWithOneItem(NewLogFrame(frm, True))
@@ -275,6 +291,31 @@ Public Class DetailsBTests
     End Sub
 
     <Fact>
+    Public Sub IndicatorDetail_LastResponseUnitChosen_IsUndoneAsAnEdit()
+        Dim frm As frmLogFrame = MainForm()
+        Dim lf As LogFrame = NewLogFrame(frm, False)
+        Dim objIndicator As Indicator = IncomeIndicator(lf)
+        Dim dgv As DataGridViewResponses = CType(SelectCell(frm, "IndRTF", lf.Goals(0)), DetailIndicator).dgvResponses
+
+        ' The user clicks the unit of "Savings", the last response, picks "persons" and clicks the
+        ' log frame grid.
+        Dim intColumn As Integer = dgv.Columns("Unit").Index
+        dgv.CurrentCell = dgv.Item(intColumn, 1)
+        Raise(dgv, "OnCellClick", New DataGridViewCellEventArgs(intColumn, 1))
+        Dim cmbUnit As ComboBox = CType(dgv.EditingControl, ComboBox)
+        cmbUnit.Focus()
+        Application.DoEvents()
+        cmbUnit.SelectedIndex = cmbUnit.FindStringExact("persons")
+        frm.dgLogFrame.Select()
+        Application.DoEvents()
+        Assert.Equal("pers.", objIndicator.Responses(1).Unit)
+
+        frm.Undo(0)
+        Assert.Equal(2, objIndicator.Responses.Count)
+        Assert.NotEqual("pers.", objIndicator.Responses(1).Unit)
+    End Sub
+
+    <Fact>
     Public Sub IndicatorDetail_NewResponseRowLeftUnedited_AddsNoResponse()
         Dim frm As frmLogFrame = MainForm()
         Dim lf As LogFrame = NewLogFrame(frm, False)
@@ -288,6 +329,15 @@ Public Class DetailsBTests
         frm.dgLogFrame.Select()
         Application.DoEvents()
         Assert.Equal(2, objIndicator.Responses.Count)
+    End Sub
+
+    <Fact>
+    Public Sub RangeDialog_NegativeMinimumTyped_IsReadAsItsValue()
+        Dim dlg As New ucDialogRange
+        ' The user types a minus sign, then 5.
+        dlg.tbMinValue.Text = "-"
+        dlg.tbMinValue.Text = "-5"
+        Assert.Equal(-5.0!, dlg.tbMinValue.Value)
     End Sub
 
     <Fact>

@@ -39,4 +39,21 @@ Public Class QADetailsTests
         Assert.Equal(5, objAnswers(4).Target)
     End Sub
 
+    <Fact>
+    Public Sub SemanticDifferential_RemovedClass_TakesItsAnswersAlong()
+        Dim objIndicator As New Indicator
+        objIndicator.Responses.Add(New Response)
+        Dim pane As DetailIndicator = IndicatorPane(objIndicator)
+        pane.ToolStripMenuItemSemanticDifferential.PerformClick()
+
+        ' The user selects the second class and removes it.
+        Dim dgv As DataGridViewResponsesScales = CType(pane.dgvResponses, DataGridViewResponsesScales)
+        dgv.CurrentCell = dgv.Item(If(dgv.ShowLabels, 2, 1), 0)
+        pane.ToolStripButtonRemoveClass.PerformClick()
+
+        Dim objAnswers As IntegerResponses = objIndicator.Responses(0).IntegerResponses
+        Assert.Equal(4, objAnswers.Count)
+        Assert.Equal(3, objAnswers(1).Target)
+    End Sub
+
 End Class
