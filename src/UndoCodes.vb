@@ -3,7 +3,8 @@
 ''' UndoListItem.ObjectType (the kind of object), under the names that the files use. Each action
 ''' code stands once in eUndoActionList and every other action name points at it; every object
 ''' name points at LogFrame.ObjectTypes. So a change recorded under one name is undone and redone
-''' by the handler of frmLogFrame.6/7/8.vb that tests another.
+''' by the handler of frmLogFrame's PrintAndUndo, UndoResponsesAndPartners or
+''' UndoTargetGroupsAndBudget file that tests another.
 ''' </summary>
 Public Enum eUndoActionList As Integer
     StartBuffer = -1    'buffer primed, nothing pending
@@ -60,8 +61,8 @@ Public Enum AddToUndoBuffer As Integer
 End Enum
 
 ''' <summary>
-''' frmLogFrame.8.vb: Removed is the undo of an addition (the item is taken out), Deleted the undo
-''' of a deletion (OldValue goes back in).
+''' frmLogFrame.UndoTargetGroupsAndBudget.vb: Removed is the undo of an addition (the item is taken
+''' out), Deleted the undo of a deletion (OldValue goes back in).
 ''' </summary>
 Public Enum UndoActionKey As Integer
     Removed = eUndoActionList.Insert
@@ -69,8 +70,8 @@ Public Enum UndoActionKey As Integer
 End Enum
 
 ''' <summary>
-''' frmLogFrame.7.vb: Add*/New* are additions, Remove*/Delete* deletions (by a command or by a
-''' drag of the grid).
+''' frmLogFrame.UndoResponsesAndPartners.vb: Add*/New* are additions, Remove*/Delete* deletions (by a
+''' command or by a drag of the grid).
 ''' </summary>
 Public Enum UndoActions As Integer
     AddVerificationSource = eUndoActionList.Insert
