@@ -58,7 +58,7 @@ Public Class CheckBoxLF
             With frmLogFrame
                 .UndoBuffer.OldValue = Not Me.Checked
                 .UndoBuffer.NewValue = Me.Checked
-                If .UndoBuffer.OldValue <> .UndoBuffer.NewValue Then .AddToUndoList()
+                .AddToUndoList()
             End With
         End If
 
