@@ -534,7 +534,7 @@ Public Class DataGridViewResponsesBoolean
 
 #Region "Data Pushing/Pulling"
 
-    Private Sub DataGridViewResponseClasses_CellValueNeeded(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellValueEventArgs) Handles Me.CellValueNeeded
+    Private Sub DataGridViewResponsesBoolean_CellValueNeeded(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellValueEventArgs) Handles Me.CellValueNeeded
 
         Dim strColumnName As String = Me.Columns(e.ColumnIndex).Name
 

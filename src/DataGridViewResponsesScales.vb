@@ -626,7 +626,7 @@ Public Class DataGridViewResponsesScales
         frmLogFrame.AddToUndoList()
     End Sub
 
-    Private Sub DataGridViewResponsesOrdinal_CellValidated(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles Me.CellValidated
+    Private Sub DataGridViewResponsesScales_CellValidated(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles Me.CellValidated
         'This code makes sure the Ordinal 3 and 4 column's target is always updated.
         Dim intColumnOffset As Integer
         If ShowLabels Then intColumnOffset = 1
@@ -643,7 +643,7 @@ Public Class DataGridViewResponsesScales
         End If
     End Sub
 
-    Private Sub DataGridViewResponseClasses_CellValueNeeded(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellValueEventArgs) Handles Me.CellValueNeeded
+    Private Sub DataGridViewResponsesScales_CellValueNeeded(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellValueEventArgs) Handles Me.CellValueNeeded
         Dim strColName As String = Me.Columns(e.ColumnIndex).Name
         Dim objResp As Response = Nothing
         Dim intIndex As Integer
@@ -679,7 +679,7 @@ Public Class DataGridViewResponsesScales
         End If
     End Sub
 
-    Private Sub DataGridViewResponseClasses_CellValuePushed(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellValueEventArgs) Handles Me.CellValuePushed
+    Private Sub DataGridViewResponsesScales_CellValuePushed(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellValueEventArgs) Handles Me.CellValuePushed
         Dim boolNew As Boolean
         Dim strColName As String = Me.Columns(e.ColumnIndex).Name
         Dim objResp As Response = Nothing
