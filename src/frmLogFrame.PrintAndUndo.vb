@@ -185,6 +185,8 @@ Partial Public Class frmLogFrame
                           , UndoBuffer.Index, UndoBuffer.IncludeNext)
         ' The newest entry goes to index 0. Undo and Redo always take their entries from index 0.
         UndoList.Insert(0, anItem)
+        ' A group count belongs to this entry alone, not to the ones recorded after it.
+        UndoBuffer.IncludeNext = 0
       End If
     End If
   End Sub

@@ -54,6 +54,11 @@ Public Class QADetailsTests
         Dim objAnswers As IntegerResponses = objIndicator.Responses(0).IntegerResponses
         Assert.Equal(4, objAnswers.Count)
         Assert.Equal(3, objAnswers(1).Target)
+
+        ' The user then changes that answer and undoes the change only.
+        dgv.Item(If(dgv.ShowLabels, 2, 1), 0).Value = 2
+        BrareDex.LogFramer.My.MyProject.Forms.frmLogFrame.Undo(0)
+        Assert.Equal(4, objIndicator.ResponseClasses.Count)
     End Sub
 
 End Class
