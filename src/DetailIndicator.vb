@@ -543,17 +543,10 @@ Public Class DetailIndicator
 
     Private Sub ToolStripDropDownButtonQuestionType_DropDownOpening(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripDropDownButtonQuestionType.DropDownOpening
         If CurrentIndicator IsNot Nothing Then
-            For iCount As Integer = 0 To ToolStripDropDownButtonQuestionType.DropDownItems.Count - 1
-                ' Only menu items carry a check state. The loop resets all entries and submenus, then
-                ' the Select checks every entry for the current type. For 20, 21 and 50 that is
-                ' one top-level and one submenu entry.
-                If ToolStripDropDownButtonQuestionType.DropDownItems.Item(iCount).GetType Is GetType(ToolStripMenuItem) Then
-                    With DirectCast(ToolStripDropDownButtonQuestionType.DropDownItems.Item(iCount), ToolStripMenuItem)
-                        .CheckState = CheckState.Unchecked
-                        UncheckMenuItems(.DropDownItems)
-                    End With
-                End If
-            Next
+            ' Only menu items carry a check state. All entries and submenus are reset, then the
+            ' Select checks every entry for the current type. For 20, 21 and 50 that is one
+            ' top-level and one submenu entry.
+            UncheckMenuItems(ToolStripDropDownButtonQuestionType.DropDownItems)
             Select Case CurrentIndicator.ResponseType
                 Case 10 'Open
                     ToolStripMenuItemOpenEnded.CheckState = CheckState.Checked
