@@ -266,6 +266,19 @@ Public Class DetailsBTests
         Return objIndicator
     End Function
 
+    ''' <summary>
+    ''' In the open unit list of the grid's current cell, the user picks the unit and clicks the log
+    ''' frame grid.
+    ''' </summary>
+    Private Shared Sub PickUnitAndLeave(ByVal frm As frmLogFrame, ByVal dgv As DataGridView, ByVal strUnit As String)
+        Dim cmbUnit As ComboBox = CType(dgv.EditingControl, ComboBox)
+        cmbUnit.Focus()
+        Application.DoEvents()
+        cmbUnit.SelectedIndex = cmbUnit.FindStringExact(strUnit)
+        frm.dgLogFrame.Select()
+        Application.DoEvents()
+    End Sub
+
     <Fact>
     Public Sub IndicatorDetail_ResponseUnitChosen_ReachesResponse_AndIsUndone()
         Dim frm As frmLogFrame = MainForm()
@@ -277,12 +290,7 @@ Public Class DetailsBTests
         ' "persons" and clicks the log frame grid.
         dgv.CurrentCell = dgv.Item(0, dgv.NewRowIndex)
         ClickFirstRowCell(dgv, "Unit")
-        Dim cmbUnit As ComboBox = CType(dgv.EditingControl, ComboBox)
-        cmbUnit.Focus()
-        Application.DoEvents()
-        cmbUnit.SelectedIndex = cmbUnit.FindStringExact("persons")
-        frm.dgLogFrame.Select()
-        Application.DoEvents()
+        PickUnitAndLeave(frm, dgv, "persons")
         Assert.Equal(2, objIndicator.Responses.Count)
         Assert.Equal("pers.", objIndicator.Responses(0).Unit)
 
@@ -302,12 +310,7 @@ Public Class DetailsBTests
         Dim intColumn As Integer = dgv.Columns("Unit").Index
         dgv.CurrentCell = dgv.Item(intColumn, 1)
         Raise(dgv, "OnCellClick", New DataGridViewCellEventArgs(intColumn, 1))
-        Dim cmbUnit As ComboBox = CType(dgv.EditingControl, ComboBox)
-        cmbUnit.Focus()
-        Application.DoEvents()
-        cmbUnit.SelectedIndex = cmbUnit.FindStringExact("persons")
-        frm.dgLogFrame.Select()
-        Application.DoEvents()
+        PickUnitAndLeave(frm, dgv, "persons")
         Assert.Equal("pers.", objIndicator.Responses(1).Unit)
 
         frm.Undo(0)
