@@ -92,10 +92,10 @@ Partial Public Class frmLogFrame
                     End If
                 Else
                     ' When no cell is being edited, the whole value of the current cell is taken,
-                    ' provided that cell is selected.
+                    ' provided that cell is selected and holds text.
                     If Not CurrentDataGridView Is Nothing Then
                         With CurrentDataGridView
-                            If .CurrentCell.Selected Then
+                            If .CurrentCell.Selected AndAlso Convert.ToString(.CurrentCell.Value) <> "" Then
                                 Clipboard.SetText(.CurrentCell.Value.ToString)
                                 ' Cells that are not of type String are reset to 0 rather than an
                                 ' empty string.
@@ -116,7 +116,7 @@ Partial Public Class frmLogFrame
                     ' from TextBox.
                     If objActiveControl.GetType Is GetType(TextBox) Or objActiveControl.GetType Is GetType(TextBoxLF) Or objActiveControl.GetType Is GetType(SimpleNumericTextBox) Then
                         DirectCast(objActiveControl, TextBox).Cut()
-                    ElseIf objActiveControl.GetType Is GetType(ComboBoxText) Then
+                    ElseIf objActiveControl.GetType Is GetType(ComboBoxText) AndAlso DirectCast(objActiveControl, ComboBoxText).SelectedText <> "" Then
                         Clipboard.SetText(DirectCast(objActiveControl, ComboBoxText).SelectedText)
                     End If
                 End If
@@ -141,7 +141,7 @@ Partial Public Class frmLogFrame
                 Else
                     If Not CurrentDataGridView Is Nothing Then
                         With CurrentDataGridView
-                            If .CurrentCell.Selected Then
+                            If .CurrentCell.Selected AndAlso Convert.ToString(.CurrentCell.Value) <> "" Then
                                 Clipboard.SetText(.CurrentCell.Value.ToString)
                             End If
                         End With
@@ -152,7 +152,7 @@ Partial Public Class frmLogFrame
                 If Not objActiveControl Is Nothing Then
                     If objActiveControl.GetType Is GetType(TextBox) Or objActiveControl.GetType Is GetType(TextBoxLF) Or objActiveControl.GetType Is GetType(SimpleNumericTextBox) Then
                         DirectCast(objActiveControl, TextBox).Copy()
-                    ElseIf objActiveControl.GetType Is GetType(ComboBoxText) Then
+                    ElseIf objActiveControl.GetType Is GetType(ComboBoxText) AndAlso DirectCast(objActiveControl, ComboBoxText).SelectedText <> "" Then
                         Clipboard.SetText(DirectCast(objActiveControl, ComboBoxText).SelectedText)
                     End If
                 End If
@@ -160,10 +160,9 @@ Partial Public Class frmLogFrame
 
     End Sub
     Private Sub PasteToolStripButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles PasteToolStripButton.Click
-        Dim objEditingControl As RTFeditingControlLogFrame = CurrentEditingControl
-        If Not objEditingControl Is Nothing Then
-            objEditingControl.Paste()
-        End If
+
+        PasteText()
+
     End Sub
     ''' <summary>
     ''' Follows the same routing as CutText. The clipboard is read as plain text, so formatting is
@@ -415,12 +414,13 @@ Partial Public Class frmLogFrame
 
     ''' <summary>
     ''' A direction of 1 raises the text (superscript) and -1 lowers it (subscript). The offset
-    ''' applies only to the current editing control. With a nonzero TextSelected nothing happens.
+    ''' applies only to the current editing control, and nothing happens when no cell is being
+    ''' edited. With a nonzero TextSelected nothing happens.
     ''' </summary>
     Private Sub ChangeFontOffSet(ByVal intDirection As Integer)
         If TextSelected = 0 Then
             Dim objEditingControl As RTFeditingControlLogFrame = CurrentEditingControl
-            objEditingControl.TextOffset(intDirection)
+            If objEditingControl IsNot Nothing Then objEditingControl.TextOffset(intDirection)
         End If
     End Sub
 
@@ -630,7 +630,7 @@ Partial Public Class frmLogFrame
 
         If TextSelected = 0 Then
             Dim objEditingControl As RTFeditingControlLogFrame = CurrentEditingControl
-            objEditingControl.TextAlignment(intAlignment)
+            If objEditingControl IsNot Nothing Then objEditingControl.TextAlignment(intAlignment)
         Else
             Using objRTFPainter As New RichTextPainter()
                 For Each objGoal As Goal In LogFrame.Goals

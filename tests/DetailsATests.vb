@@ -82,6 +82,18 @@ Public Class DetailsATests
     End Sub
 
     <Fact>
+    Public Sub GoalDetail_PasteButton_PastesIntoTheProjectTitle()
+        Dim frm As frmLogFrame = MainForm()
+        Dim detail As DetailGoal = SelectStruct(frm, NewLogFrame(frm).Goals(0))
+        Clipboard.SetText("Water")
+
+        detail.tbProjectTitle.Focus()
+        frm.CurrentControlName = detail.Name
+        frm.PasteToolStripButton.PerformClick()
+        Assert.Equal("Water", detail.tbProjectTitle.Text)
+    End Sub
+
+    <Fact>
     Public Sub GoalDetail_DurationEdit_MovesEndDate_AndUndoMovesItBack()
         Dim frm As frmLogFrame = MainForm()
         Dim lf As LogFrame = NewLogFrame(frm)
