@@ -66,12 +66,13 @@ Public Class ComboBoxSelectIndex
 
     Protected Overrides Sub OnValidated(ByVal e As System.EventArgs)
         MyBase.OnValidated(e)
+        If Me.DataBindings.Count = 0 Then Return
         If Not entered Then Exit Sub
         entered = False
         With frmLogFrame
             .UndoBuffer.NewValue = Me.SelectedIndex
-            ' Adds an entry on every validation, even when the index is unchanged.
-            .AddToUndoList()
+            ' Leaving the box with the index it had on entry adds nothing.
+            If .UndoBuffer.OldValue <> .UndoBuffer.NewValue Then .AddToUndoList()
         End With
     End Sub
 

@@ -165,7 +165,7 @@ Public Class NumericTextBox
     Public Sub DisplayAsUnit()
         ' Any parse or format failure leaves the text as it was.
         Try
-            Dim sngValue As Single = ConvertToSingle(Me.Text)
+            Dim sngValue As Double = ConvertToSingle(Me.Text)
 
             ' With NrDecimals 2 and Unit "kg", this builds "#,##0.00\ 'kg'". That shows 1234.5 as
             ' "1,234.50 kg" in en-US. With 0 decimals the trailing "." shows no fraction.
@@ -197,9 +197,10 @@ Public Class NumericTextBox
 #Region "Private helper functions"
     ''' <summary>
     ''' The unit is stripped only when the text ends with it, but Replace removes every occurrence.
-    ''' Empty text gives 0. Anything else must parse in the current culture.
+    ''' Empty text gives 0. Anything else must parse in the current culture. It is read as a Double,
+    ''' so that DisplayAsUnit shows an amount such as 1234567.89 with all its digits.
     ''' </summary>
-    Private Function ConvertToSingle(ByVal strText As String) As Single
+    Private Function ConvertToSingle(ByVal strText As String) As Double
         ' remove unit from the text
         If Me.Unit <> "" Then
             Dim tmpUnit As String = Me.Unit
@@ -213,12 +214,12 @@ Public Class NumericTextBox
             Dim pctSymbol As String = CultureInfo.CurrentCulture.NumberFormat.PercentSymbol
             If strText.Contains(pctSymbol) Then
                 strText = strText.Replace(pctSymbol, "").Trim()
-                If strText <> "" Then Return Convert.ToSingle(strText) / 100
+                If strText <> "" Then Return Convert.ToDouble(strText) / 100
             End If
         End If
 
         If strText <> "" Then
-            Return Convert.ToSingle(strText)
+            Return Convert.ToDouble(strText)
         Else
             Return 0
         End If

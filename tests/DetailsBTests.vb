@@ -132,6 +132,30 @@ Public Class DetailsBTests
     End Sub
 
     <Fact>
+    Public Sub ActivityDetail_UnitEnteredAndLeftUnchanged_AddsNoUndoEntry()
+        Dim frm As frmLogFrame = MainForm()
+        Dim detail As DetailActivity = SelectCell(frm, "StructRTF", FirstActivity(NewLogFrame(frm, False)))
+
+        Raise(detail.cmbDurationUnit, "OnEnter", EventArgs.Empty)
+        Raise(detail.cmbDurationUnit, "OnValidating", New CancelEventArgs)
+        Raise(detail.cmbDurationUnit, "OnValidated", EventArgs.Empty)
+        Assert.Equal(0, frm.UndoList.Count)
+    End Sub
+
+    <Fact>
+    Public Sub ActivityDetail_CopyInOrganisationWithNothingSelected_KeepsTheClipboard()
+        Dim frm As frmLogFrame = MainForm()
+        Dim detail As DetailActivity = SelectCell(frm, "StructRTF", FirstActivity(NewLogFrame(frm, False)))
+        Clipboard.SetText("Rain")
+
+        detail.cmbOrganisation.Focus()
+        frm.CurrentControlName = detail.Name
+        frm.CopyToolStripButton.PerformClick()
+        frm.CutToolStripButton.PerformClick()
+        Assert.Equal("Rain", Clipboard.GetText)
+    End Sub
+
+    <Fact>
     Public Sub VerificationSourceDetail_FrequencyEdit_ReachesSource_AndIsUndone()
         Dim frm As frmLogFrame = MainForm()
         Dim lf As LogFrame = NewLogFrame(frm, False)
@@ -212,6 +236,25 @@ Public Class DetailsBTests
         Raise(dgv, "OnRowValidated", New DataGridViewCellEventArgs(intColumn, 0))
         Assert.Equal(2.0!, objItem.Number)
         Assert.Equal(300.0!, objResource.BudgetValue)
+    End Sub
+
+    <Fact>
+    Public Sub ResourceDetail_ToolbarOnAnEmptyUnitCell_ChangesNothing()
+        Dim frm As frmLogFrame = MainForm()
+        Dim objResource As Resource = ResourceWithOneItem(NewLogFrame(frm, True))
+        objResource.BudgetItems(0).NumberUnit = ""
+        Dim dgv As DataGridViewBudgetItems = CType(SelectCell(frm, "IndRTF", objResource), DetailResource).dgvBudgetItems
+        Clipboard.SetText("Rain")
+
+        ' The user clicks the empty unit next to the quantity, then the toolbar's buttons.
+        ClickFirstRowCell(dgv, "NumberUnit")
+        frm.CurrentControlName = "DetailResource"
+        frm.CopyToolStripButton.PerformClick()
+        frm.CutToolStripButton.PerformClick()
+        frm.buttonTextSuperscript.PerformClick()
+        frm.buttonParAlignCentre.PerformClick()
+        Assert.Equal("Rain", Clipboard.GetText)
+        Assert.Equal("", objResource.BudgetItems(0).NumberUnit)
     End Sub
 
     <Fact>
@@ -341,6 +384,15 @@ Public Class DetailsBTests
         dlg.tbMinValue.Text = "-"
         dlg.tbMinValue.Text = "-5"
         Assert.Equal(-5.0!, dlg.tbMinValue.Value)
+    End Sub
+
+    <Fact>
+    Public Sub RangeDialog_AmountWithCents_IsShownWithAllItsDigits()
+        Dim dlg As New ucDialogRange
+        dlg.tbMinValue.NrDecimals = 2
+        dlg.tbMinValue.Text = "1234567.89"
+        dlg.tbMinValue.DisplayAsUnit()
+        Assert.Equal((1234567.89).ToString("#,##0.00"), dlg.tbMinValue.Text)
     End Sub
 
     <Fact>
