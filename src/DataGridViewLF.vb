@@ -616,10 +616,10 @@ Partial Public Class DataGridViewLF
 
         If intRow < Grid.Count Then
             ' The copy takes the current row's indexes and Struct. In section 4, with
-            ' setShowMeansBudget on, it is built as a resource row.
+            ' setShowMeansBudget on, the row is a resource row, for its first edit and its later ones.
+            Dim r As GridRow = Grid(intRow)
+            If r.Section = 4 And My.Settings.setShowMeansBudget Then boolRsc = True
             If rowEditByUser Is Nothing Then
-                Dim r As GridRow = Grid(intRow)
-                If r.Section = 4 And My.Settings.setShowMeansBudget Then boolRsc = True
                 If Not boolRsc Then
                     rowEditByUser = New GridRow(intSect, r.IndicatorIndex, r.VerificationSourceIndex, r.AssumptionIndex, r.Struct)
                 Else
@@ -1282,7 +1282,7 @@ Partial Public Class DataGridViewLF
                 ResourceBudgetImage(rCell, selRsc, CellGraphics)
             End If
 
-            intPaintHeight = selRsc.CellImage.Height
+            If Not selRsc.CellImageBudget Is Nothing Then intPaintHeight = selRsc.CellImageBudget.Height
             Dim r As New Rectangle(0, 0, rCell.Width, intPaintHeight)
 
             If frmLogFrame.SelectedAllResourceBudgets Then CellGraphics.FillRectangle(SystemBrushes.Highlight, rCell)
@@ -2280,8 +2280,9 @@ Partial Public Class DataGridViewLF
 
             Select Case Grid(intRowIndex).RowType
                 Case 1, 2, 3
-                    ' Recurses until a data row is reached.
+                    ' Recurses until a data row is reached; that call places the cell.
                     MoveCurrentCell(intColumnIndex, intRowIndex, boolShift)
+                    Exit Sub
                 Case Else
                     MoveCurrentCell_MergedCell(intColumnIndex, intRowIndex)
             End Select
@@ -4961,6 +4962,7 @@ Partial Public Class DataGridViewLF
         'If the drop row has no struct: add a new struct.
         If selStruct Is Nothing Then
             selStruct = LogFrame.AddNewStruct(DropGridRow.Section)
+            DropGridRow.Struct = selStruct
             Grid.Insert(intNewPos + 1, New GridRow(DropGridRow.Section))
         End If
 

@@ -110,6 +110,24 @@ Public Class QAGridTests
     End Sub
 
     <Fact>
+    Public Sub ClickOnTheOutputsTitle_WithRepeatedPurposes_GoesToTheFirstOutput()
+        Dim frm As frmLogFrame = MainFormWithGoals("Health improves")
+        frm.LogFrame.AddNewStruct(LogFrame.SectionTypes.OutputsSection).SetText("Wells built")
+        frm.RepeatPurposesToolStripMenuItem.PerformClick()
+        Try
+            Dim dgv As DataGridViewLF = frm.dgLogFrame
+            Dim intTitle As Integer
+            While dgv.Grid(intTitle).Section < 3
+                intTitle += 1
+            End While
+            dgv.MoveCurrentCell(dgv.Columns("StructRTF").Index, intTitle, False)
+            Assert.Same(frm.LogFrame.Purposes(0).Outputs(0), dgv.Grid(dgv.CurrentCell.RowIndex).Struct)
+        Finally
+            frm.RepeatPurposesToolStripMenuItem.PerformClick()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub EditorOfAnEmptyCell_EnteredAndLeft_AddsNoItem()
         Dim frm As frmLogFrame = MainFormWithGoals("Health improves")
         Dim objGoal As Goal = frm.LogFrame.Goals(0)
