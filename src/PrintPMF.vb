@@ -695,8 +695,9 @@ Public Class PrintPMF
 
             PrintColumnHeaders(g)
 
-            ' Continuations are drawn in column order. Only the targets continuation moves
-            ' intLastRowY down, so it decides where the next row starts.
+            ' Continuations start where the rows do, below the column headers. The targets
+            ' continuation comes last: only it moves intLastRowY down, so it decides where the next
+            ' row starts.
             If RestHeightOfClippedStruct > 0 Then
                 PrintPage_PrintClippedStruct(g)
             End If
@@ -705,12 +706,12 @@ Public Class PrintPMF
                 PrintPage_PrintClippedIndicator(g)
             End If
 
-            If RestHeightOfClippedTargets > 0 Then
-                PrintPage_PrintClippedTargets(g)
-            End If
-
             If RestHeightOfClippedVerificationSource > 0 Then
                 PrintPage_PrintClippedVerificationSource(g)
+            End If
+
+            If RestHeightOfClippedTargets > 0 Then
+                PrintPage_PrintClippedTargets(g)
             End If
 
 
