@@ -414,8 +414,8 @@ Partial Public Class frmLogFrame
 
     ''' <summary>
     ''' A direction of 1 raises the text (superscript) and -1 lowers it (subscript). The offset
-    ''' applies only to the current editing control, and nothing happens when no cell is being
-    ''' edited. With a nonzero TextSelected nothing happens.
+    ''' applies only to the current editing control, and nothing happens when the current cell has
+    ''' no text editor. With a nonzero TextSelected nothing happens.
     ''' </summary>
     Private Sub ChangeFontOffSet(ByVal intDirection As Integer)
         If TextSelected = 0 Then
