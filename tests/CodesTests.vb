@@ -155,6 +155,32 @@ Public Class CodesTests
     End Sub
 
     <Fact>
+    Public Sub TelephoneNumberAddedInOrganisationList_IsAddedAgainByRedo()
+        Dim frm As frmLogFrame = MainForm()
+        Dim lf As LogFrame = NewLogFrame(frm)
+        Dim objOrganisation As New Organisation
+        lf.Partners.Add(objOrganisation)
+
+        Dim lvTelephoneNumbers As ucListViewTelephoneNumbers = Shown(New ucListViewTelephoneNumbers)
+        lvTelephoneNumbers.TelephoneNumbers = objOrganisation.TelephoneNumbers
+        Using tmrUser As Timer = UserInWindow(Function(f) TypeOf f Is DialogTelephoneNumber, _
+                                              Sub(f)
+                                                  WriteInto(CType(f, DialogTelephoneNumber).tbNumber, "+32 2 123 45 67")
+                                                  CType(f, DialogTelephoneNumber).OK_Button.PerformClick()
+                                              End Sub)
+            lvTelephoneNumbers.NewTelephoneNumberDetails()
+        End Using
+        Dim objTelephoneNumber As TelephoneNumber = objOrganisation.TelephoneNumbers(0)
+
+        frm.Undo(0)
+        Assert.Equal(0, objOrganisation.TelephoneNumbers.Count)
+        frm.Redo(0)
+        Assert.Equal(1, objOrganisation.TelephoneNumbers.Count)
+        Assert.Same(objTelephoneNumber, objOrganisation.TelephoneNumbers(0))
+        Assert.Equal("+32 2 123 45 67", objTelephoneNumber.Number)
+    End Sub
+
+    <Fact>
     Public Sub PartnerRemovedFromPartnerList_IsPutBackByUndoOrganisation()
         Dim frm As frmLogFrame = MainForm()
         Dim lf As LogFrame = NewLogFrame(frm)
